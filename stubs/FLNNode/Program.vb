@@ -37,6 +37,7 @@ Public Class Node
     Public ReadOnly Address As Net.IPAddress
     Public ReadOnly No As Integer
     Private ReadOnly mLock As New Object
+    Private ReadOnly mUdp As Net.Sockets.UdpClient
 
     '設定
     Private mName As String
@@ -65,6 +66,7 @@ Public Class Node
 
     Public Sub New(ByVal pAddress As Net.IPAddress)
         Address = pAddress
+        mUdp = New Net.Sockets.UdpClient(New Net.IPEndPoint(Address, Program.PORT))
         No = pAddress.GetAddressBytes()(3)
         mName = "NODE" & No.ToString("000")
         mCom1Adr = ((No - 1) Mod 32) * &H10
@@ -79,10 +81,16 @@ Public Class Node
     End Sub
 
     Public Sub Run()
-        Using udp As New Net.Sockets.UdpClient(New Net.IPEndPoint(Address, Program.PORT))
+        Using udp As Net.Sockets.UdpClient = mUdp
             While True
                 Dim remote As New Net.IPEndPoint(Net.IPAddress.Any, 0)
-                Dim req As Byte() = udp.Receive(remote)
+                Dim req As Byte()
+                Try
+                    req = udp.Receive(remote)
+                Catch ex As Net.Sockets.SocketException
+                    'an earlier answer found its requester gone
+                    Continue While
+                End Try
                 If req.Length < 64 OrElse Text.Encoding.ASCII.GetString(req, 0, 4) <> "FACN" Then
                     Continue While
                 End If

@@ -1,0 +1,93 @@
+''' <summary>
+''' Runs the node stand-in (stubs/FLNNode) on 127.0.1.1-127.0.1.3 for the tests that talk to nodes,
+''' and sets up what MyApplication sets up at start: the log and the settings.
+''' </summary>
+Public Class NodesFixture
+    Implements IDisposable
+
+    Public Const NET As String = "127.0.1"
+    Private ReadOnly mProcess As Process
+
+    Public Sub New()
+        Dim strExe As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "FLNNode", "bin", "Debug", "net48", "FLNNode.exe"))
+        mProcess = Process.Start(New ProcessStartInfo("mono", """" & strExe & """ " & NET & ".1 " & NET & ".2 " & NET & ".3") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True})
+        mProcess.StandardOutput.ReadLine()
+        Ui.StartApp()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mProcess.Kill()
+    End Sub
+End Class
+
+<CollectionDefinition("Nodes")>
+Public Class NodesCollection
+    Implements ICollectionFixture(Of NodesFixture)
+End Class
+
+''' <summary>
+''' Drives the screens: answers their message boxes and records what they said.
+''' </summary>
+Public Module Ui
+
+    Public Messages As New List(Of String)
+
+    Public Sub StartApp()
+        If GclsLogOutput Is Nothing Then GclsLogOutput = New clsLog("SysLog")
+        GAppSetting = New stcAppSetting With {.strIP1 = "", .strIP2 = "", .strIP3 = "", .strIP4_1 = "", .strIP4_2 = "",
+                                              .intResTimeOut = 500, .strSelectNodeList = ""}
+        GboolExecFlg = False
+    End Sub
+
+    ''' <summary>
+    ''' Runs pAction, closing each message box it shows with pReply; returns their texts.
+    ''' </summary>
+    Public Function Answer(ByVal pAction As Action, Optional ByVal pReply As DialogResult = DialogResult.OK) As List(Of String)
+        Messages = New List(Of String)
+        Dim tmr As New Timer With {.Interval = 50}
+        AddHandler tmr.Tick, Sub()
+                                 For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList
+                                     If frm.GetType.Name = "MessageBoxForm" Then
+                                         Messages.Add(MessageText(frm))
+                                         frm.DialogResult = pReply
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Try
+            pAction()
+        Finally
+            tmr.Stop()
+            tmr.Dispose()
+        End Try
+        Return Messages
+    End Function
+
+    Private Function MessageText(ByVal frm As Form) As String
+        For Each fld As Reflection.FieldInfo In frm.GetType.GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            If fld.FieldType Is GetType(String) AndAlso fld.Name.Contains("text") Then
+                Return CStr(fld.GetValue(frm))
+            End If
+        Next
+        Return frm.Text
+    End Function
+
+    ''' <summary>
+    ''' The node search screen, shown, after a search of NET.1 ~ pLast.
+    ''' </summary>
+    Public Function SearchedNodeList(Optional ByVal pLast As Integer = 3) As mdiNodeList
+        Dim frm As New mdiNodeList
+        frm.Show()
+        SetText(frm, NodesFixture.NET.Split("."c), pLast)
+        Answer(Sub() frm.cmdSearch.PerformClick())
+        Return frm
+    End Function
+
+    Public Sub SetText(ByVal frm As mdiNodeList, ByVal parts() As String, ByVal pLast As Integer)
+        frm.chkMyNetwork.Checked = False
+        frm.txtIP1.Text = parts(0) : frm.txtIP2.Text = parts(1) : frm.txtIP3.Text = parts(2)
+        frm.txtIP4_1.Text = "1" : frm.txtIP4_2.Text = pLast.ToString : frm.txtTimeOut.Text = "300"
+    End Sub
+
+End Module
