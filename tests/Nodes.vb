@@ -41,9 +41,11 @@ Public Module Ui
     End Sub
 
     ''' <summary>
-    ''' Runs pAction, closing each message box it shows with pReply; returns their texts.
+    ''' Runs pAction and waits for the command it starts to end, closing each message box shown with
+    ''' pReply; pOnDialog gets any other modal screen before it is closed. Returns the texts.
     ''' </summary>
-    Public Function Answer(ByVal pAction As Action, Optional ByVal pReply As DialogResult = DialogResult.OK) As List(Of String)
+    Public Function Answer(ByVal pAction As Action, Optional ByVal pReply As DialogResult = DialogResult.OK,
+                           Optional ByVal pOnDialog As Action(Of Form) = Nothing) As List(Of String)
         Messages = New List(Of String)
         Dim tmr As New Timer With {.Interval = 50}
         AddHandler tmr.Tick, Sub()
@@ -51,12 +53,23 @@ Public Module Ui
                                      If frm.GetType.Name = "MessageBoxForm" Then
                                          Messages.Add(MessageText(frm))
                                          frm.DialogResult = pReply
+                                     ElseIf pOnDialog IsNot Nothing AndAlso frm.Modal AndAlso frm.Visible Then
+                                         tmr.Stop()
+                                         pOnDialog(frm)
+                                         frm.Dispose()
+                                         tmr.Start()
                                      End If
                                  Next
                              End Sub
         tmr.Start()
         Try
             pAction()
+            'a reply that comes later through CmdRecv ends the command
+            Dim dtStart As Date = Now
+            While GboolExecFlg AndAlso (Now - dtStart).TotalSeconds < 10
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            End While
         Finally
             tmr.Stop()
             tmr.Dispose()
