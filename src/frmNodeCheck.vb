@@ -525,7 +525,7 @@ Public Class frmNodeCheck
     End Sub
 
     '測定画面 アクティブイベントハンドラー
-    Private Sub frmNodeCheck_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmNodeCheck_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated, Me.Shown
 
         Dim strMethodName As String = "frmNodeCheck_Activated"
 
