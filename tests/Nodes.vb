@@ -47,16 +47,18 @@ Public Module Ui
     Public Function Answer(ByVal pAction As Action, Optional ByVal pReply As DialogResult = DialogResult.OK,
                            Optional ByVal pOnDialog As Action(Of Form) = Nothing) As List(Of String)
         Messages = New List(Of String)
+        Dim frmsOpen As List(Of Form) = Application.OpenForms.Cast(Of Form).ToList
         Dim tmr As New Timer With {.Interval = 50}
         AddHandler tmr.Tick, Sub()
                                  For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList
                                      If frm.GetType.Name = "MessageBoxForm" Then
                                          Messages.Add(MessageText(frm))
                                          frm.DialogResult = pReply
-                                     ElseIf pOnDialog IsNot Nothing AndAlso frm.Modal AndAlso frm.Visible Then
+                                     ElseIf pOnDialog IsNot Nothing AndAlso frm.Modal AndAlso frm.Visible AndAlso Not frmsOpen.Contains(frm) Then
                                          tmr.Stop()
                                          pOnDialog(frm)
-                                         frm.Dispose()
+                                         'a file dialog keeps its form for the next use
+                                         If frm.GetType.Assembly Is GetType(mdiNodeList).Assembly Then frm.Dispose() Else frm.Close()
                                          tmr.Start()
                                      End If
                                  Next
@@ -96,6 +98,28 @@ Public Module Ui
         Answer(Sub() frm.cmdSearch.PerformClick())
         Return frm
     End Function
+
+    ''' <summary>
+    ''' For pOnDialog: names pPath in the screen's file dialog and accepts it, as a user does there.
+    ''' </summary>
+    Public Function ChooseFile(ByVal pDialog As FileDialog, ByVal pPath As String) As Action(Of Form)
+        Return Sub(frm As Form)
+                   Dim flg As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                   DirectCast(GetType(FileDialog).GetField("fileNameComboBox", flg).GetValue(pDialog), ComboBox).Text = pPath
+                   DirectCast(GetType(FileDialog).GetField("openSaveButton", flg).GetValue(pDialog), Button).PerformClick()
+               End Sub
+    End Function
+
+    Public Function TempFile(ByVal pExt As String) As String
+        Return IO.Path.Combine(IO.Path.GetTempPath, Guid.NewGuid.ToString("N") & pExt)
+    End Function
+
+    ''' <summary>
+    ''' Raises a control's event that a user's focus or click raises, e.g. "OnLeave", "OnActivated".
+    ''' </summary>
+    Public Sub Raise(ByVal ctl As Control, ByVal pMethod As String)
+        ctl.GetType.GetMethod(pMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
+    End Sub
 
     Public Sub SetText(ByVal frm As mdiNodeList, ByVal parts() As String, ByVal pLast As Integer)
         frm.chkMyNetwork.Checked = False
