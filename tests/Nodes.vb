@@ -46,13 +46,14 @@ Public Module Ui
     ''' </summary>
     Public Function Answer(ByVal pAction As Action, Optional ByVal pReply As DialogResult = DialogResult.OK,
                            Optional ByVal pOnDialog As Action(Of Form) = Nothing) As List(Of String)
-        Messages = New List(Of String)
+        Dim lstSaid As New List(Of String)
+        Messages = lstSaid
         Dim frmsOpen As List(Of Form) = Application.OpenForms.Cast(Of Form).ToList
         Dim tmr As New Timer With {.Interval = 50}
         AddHandler tmr.Tick, Sub()
                                  For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList
                                      If frm.GetType.Name = "MessageBoxForm" Then
-                                         Messages.Add(MessageText(frm))
+                                         lstSaid.Add(MessageText(frm))
                                          frm.DialogResult = pReply
                                      ElseIf pOnDialog IsNot Nothing AndAlso frm.Modal AndAlso frm.Visible AndAlso Not frmsOpen.Contains(frm) Then
                                          tmr.Stop()
@@ -76,7 +77,7 @@ Public Module Ui
             tmr.Stop()
             tmr.Dispose()
         End Try
-        Return Messages
+        Return lstSaid
     End Function
 
     Private Function MessageText(ByVal frm As Form) As String

@@ -36,6 +36,77 @@ Public Class ScreenTests
         'OUT block outside the master's common area 1 (0, 16 words)
         frm.dgvIOList(5, 1).Value = "E"
         Assert.Contains(MSG_E2013, String.Join("", Answer(Sub() frm.cmdSetup.PerformClick(), DialogResult.Yes)))
+        frm.dgvIOList(2, 0).Value = ""
+        Assert.Contains("ｽﾚｰﾌﾞNo.2" & MSG_E2001, String.Join("", Answer(Sub() frm.cmdSetup.PerformClick(), DialogResult.Yes)))
+        frm.Dispose()
+        lst.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Picks pNo in frmSelectNode: a listed node from the list, any other number typed, answering its
+    ''' question pReply. Returns what the dialog said.
+    ''' </summary>
+    Private Shared Function InsertSlave(ByVal frm As mdiIOAssign, ByVal pNo As String, Optional ByVal pReply As DialogResult = DialogResult.Yes) As List(Of String)
+        Dim strSaid As New List(Of String)
+        strSaid.AddRange(Answer(Sub() frm.cmdInsert.PerformClick(), DialogResult.OK,
+               Sub(dlg As Form)
+                   Dim sel As frmSelectNode = DirectCast(dlg, frmSelectNode)
+                   If sel.lstNodeList.Items.Contains(pNo) Then
+                       sel.lstNodeList.SelectedItem = pNo
+                   Else
+                       sel.txtNodeNo.Text = pNo
+                   End If
+                   strSaid.AddRange(Answer(Sub() sel.cmdOK.PerformClick(), pReply))
+                   If sel.DialogResult <> DialogResult.OK Then sel.cmdCancel.PerformClick()
+               End Sub))
+        Return strSaid
+    End Function
+
+    <Fact>
+    Public Sub IOInsertTakesASlaveAndDeleteRemovesTheTickedRows()
+        Dim lst As mdiNodeList = SearchedNodeList()
+        Dim frm As New mdiIOAssign
+        frm.Show()
+        frm.dgvIOList.Rows.Clear()
+        frm.dgvIOList.Rows.Add()
+        Dim Cell = Function(c As Integer, r As Integer) If(CStr(frm.dgvIOList(c, r).Value), "")
+        Assert.Equal({MSG_E2002}, InsertSlave(frm, "2"))
+        frm.dgvIOList(0, 0).Value = True
+        Assert.Empty(InsertSlave(frm, "2"))
+        'a listed slave comes with its common areas, above the ticked row, which stays ticked
+        Assert.Equal({"2", "10", "16", "100", "128"}, {1, 12, 13, 14, 15}.Select(Function(c) Cell(c, 0)))
+        Assert.Equal(1, InsertSlave(frm, "200").Count)
+        Assert.Equal({"2", "200", ""}, {0, 1, 2}.Select(Function(r) Cell(1, r)))
+        Assert.Equal("", Cell(12, 1))
+        Assert.Equal({MSG_E2004}, InsertSlave(frm, "1"))
+        Assert.Equal({MSG_E2005}, InsertSlave(frm, "2"))
+        Assert.Single(InsertSlave(frm, "255"))
+        frm.dgvIOList(0, 0).Value = True
+        Assert.Equal({MSG_E2003}, InsertSlave(frm, "3"))
+        frm.dgvIOList(0, 2).Value = False
+        frm.cmdDelete.PerformClick()
+        Assert.Equal({"200", ""}, {0, 1}.Select(Function(r) Cell(1, r)))
+        frm.Dispose()
+        lst.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub IOCsvOutputThenImportGivesTheSameRows()
+        Dim lst As mdiNodeList = SearchedNodeList()
+        Dim frm As New mdiIOAssign
+        frm.Show()
+        frm.dgvIOList.Rows.Clear()
+        frm.dgvIOList.Rows.Add(New Object() {False, "2", "10", "1", "4", "0", "1", "4", "100", "2", "0", "2", "10", "16", "100", "128"})
+        frm.dgvIOList.Rows.Add(New Object() {False, "3", "20", "1", "4", "4", "1", "4", "200", "2", "10", "2", "20", "16", "200", "128"})
+        frm.dgvIOList.Rows.Add()
+        Dim strWritten = Enumerable.Range(0, 2).Select(Function(r) String.Join(",", Enumerable.Range(1, 15).Select(Function(c) CStr(frm.dgvIOList(c, r).Value)))).ToList
+        Dim strFile As String = TempFile(".CSV")
+        Answer(Sub() frm.cmdOutputCSV.PerformClick(), DialogResult.OK, ChooseFile(frm.SaveFileDialog, strFile))
+        frm.dgvIOList.Rows.Clear()
+        frm.dgvIOList.Rows.Add()
+        Answer(Sub() frm.cmdInputCSV.PerformClick(), DialogResult.OK, ChooseFile(frm.OpenFileDialog, strFile))
+        Dim strRead = Enumerable.Range(0, 2).Select(Function(r) String.Join(",", Enumerable.Range(1, 15).Select(Function(c) CStr(frm.dgvIOList(c, r).Value)))).ToList
+        Assert.Equal(strWritten, strRead)
         frm.Dispose()
         lst.Dispose()
     End Sub
@@ -55,8 +126,52 @@ Public Class ScreenTests
         Assert.Contains(MSG_N5001, Answer(Sub() frm.cmdSetup.PerformClick(), DialogResult.Yes))
         Assert.Equal("RENAMED3", frm.txtNodeName.Text.Trim)
         Assert.Equal("70", frm.txtTokenHoldTime.Text)
+        Assert.Equal("RENAMED3", CStr(SearchedNodeList().dgvNodeList.Item(2, 2).Value).Trim)
+        frm.Dispose()
+        lst.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ConfigurationChecksRejectTheirCases()
+        Dim lst As mdiNodeList = SearchedNodeList()
+        Dim frm As New mdiConfig
+        frm.Show()
+        frm.cboNodeNo.SelectedIndex = 1
+        Answer(Sub() frm.cmdRead.PerformClick())
+        Dim Said = Function() String.Join("", Answer(Sub() frm.cmdSetup.PerformClick(), DialogResult.Yes))
+        Assert.Equal(MSG_E5002, Said())
+        frm.ChkNodeName.Checked = True
+        frm.txtNodeName.Text = ""
+        Assert.Equal(MSG_E5001, Said())
+        frm.txtNodeName.Text = "ＡＢ"
+        Assert.StartsWith("ﾉｰﾄﾞ名が範囲外の値です。", Said())
+        frm.ChkNodeName.Checked = False
+        frm.chkCommon.Checked = True
+        frm.txtCommon1Adress.Text = "200"
+        Assert.StartsWith("ｺﾓﾝ1ｱﾄﾞﾚｽが範囲外の値です。", Said())
+        frm.chkCommon.Checked = False
+        frm.chkTokenHoldTime.Checked = True
         frm.txtTokenHoldTime.Text = "0"
-        Assert.NotEmpty(Answer(Sub() frm.cmdSetup.PerformClick(), DialogResult.Yes))
+        Assert.StartsWith("ﾄｰｸﾝ監視時間が範囲外の値です。", Said())
+        frm.Dispose()
+        lst.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ConfigurationCsvOutputThenImportGivesTheSameValues()
+        Dim lst As mdiNodeList = SearchedNodeList()
+        Dim frm As New mdiConfig
+        frm.Show()
+        frm.cboNodeNo.SelectedIndex = 1
+        Answer(Sub() frm.cmdRead.PerformClick())
+        Dim Boxes = Function() {frm.txtNodeName.Text, frm.txtCommon1Adress.Text, frm.txtCommon1Size.Text, frm.txtCommon2Adress.Text,
+                                frm.txtCommon2Size.Text, frm.txtTokenHoldTime.Text, frm.txtMinFrame.Text}
+        Dim strRead() As String = Boxes()
+        Dim strFile As String = TempFile(".CSV")
+        Answer(Sub() frm.cmdOutputCSV.PerformClick(), DialogResult.OK, ChooseFile(frm.SaveFileDialog, strFile))
+        frm.txtNodeName.Text = "" : frm.txtCommon1Adress.Text = "" : frm.txtTokenHoldTime.Text = ""
+        Answer(Sub() frm.cmdInputCSV.PerformClick(), DialogResult.OK, ChooseFile(frm.OpenFileDialog, strFile))
+        Assert.Equal(strRead, Boxes())
         frm.Dispose()
         lst.Dispose()
     End Sub
@@ -69,15 +184,59 @@ Public Class ScreenTests
         frm.cboNodeNo.SelectedIndex = 1
         frm.cboCommand.SelectedIndex = 1 '65004
         frm.txtAddress.Text = "10" : frm.txtSize.Text = "4" : frm.txtSendData.Text = "01 02 03 04"
-        Answer(Sub() frm.cmdSend.PerformClick())
+        Assert.Equal({MSG_N6001}, Answer(Sub() frm.cmdSend.PerformClick()))
         frm.cboCommand.SelectedIndex = 0 '65003
         frm.txtAddress.Text = "10" : frm.txtSize.Text = "4"
         Answer(Sub() frm.cmdSend.PerformClick())
-        'the header of a 4-byte read reply: FACN, TFL 68
+        'the header of a 4-byte read reply: FACN, TFL 68; then the bytes written
         Assert.Contains("46 41 43 4E 00 00 00 44", frm.txtReciveData.Text.ToUpper)
-        frm.cboCommand.SelectedIndex = 1
-        frm.txtSendData.Text = "01 0G"
-        Assert.NotEmpty(Answer(Sub() frm.cmdSend.PerformClick()))
+        Assert.Contains(vbLf & "01 02 03 04 ", frm.txtReciveData.Text)
+        frm.cboCommand.SelectedIndex = 11 '65015 message loopback
+        frm.txtSendData.Text = "AA BB CC"
+        Answer(Sub() frm.cmdSend.PerformClick())
+        Assert.Contains(vbLf & "AA BB CC ", frm.txtReciveData.Text.ToUpper)
+        frm.Dispose()
+        lst.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub GenericCommandReportsInputErrors()
+        Dim lst As mdiNodeList = SearchedNodeList()
+        Dim frm As New mdiSendRecive
+        frm.Show()
+        frm.cboNodeNo.SelectedIndex = 1
+        frm.cboCommand.SelectedIndex = 1 '65004
+        frm.txtAddress.Text = "10" : frm.txtSize.Text = "2" : frm.txtSendData.Text = "01 0G"
+        Assert.Single(Answer(Sub() frm.cmdSend.PerformClick()))
+        frm.txtSendData.Text = "01 02" : frm.txtAddress.Text = ""
+        Assert.Single(Answer(Sub() frm.cmdSend.PerformClick()))
+        frm.txtAddress.Text = "10" : frm.txtSize.Text = "0"
+        Assert.Single(Answer(Sub() frm.cmdSend.PerformClick()))
+        frm.Dispose()
+        lst.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub GenericCommandDataGoesToAndComesFromTextFiles()
+        Dim lst As mdiNodeList = SearchedNodeList()
+        Dim frm As New mdiSendRecive
+        frm.Show()
+        frm.cboNodeNo.SelectedIndex = 1
+        frm.cboCommand.SelectedIndex = 11 '65015
+        frm.txtSendData.Text = "11 22 33"
+        Answer(Sub() frm.cmdSend.PerformClick())
+        Dim strSend As String = TempFile(".txt")
+        Dim strRecv As String = TempFile(".txt")
+        Answer(Sub() frm.cmdOutputSD.PerformClick(), DialogResult.OK, ChooseFile(frm.SaveFileDialog, strSend))
+        Answer(Sub() frm.cmdOutputRD.PerformClick(), DialogResult.OK, ChooseFile(frm.SaveFileDialog, strRecv))
+        Assert.Equal("11 22 33", IO.File.ReadAllText(strSend, System.Text.Encoding.Default).Trim)
+        'the dump as shown: the header, then the data part holding what was sent
+        Dim strDump As String = IO.File.ReadAllText(strRecv, System.Text.Encoding.Default)
+        Assert.StartsWith("ＦＡリンクヘッダ", strDump)
+        Assert.Matches("データ部\s+11 22 33 ", strDump)
+        frm.txtSendData.Text = ""
+        Answer(Sub() frm.cmdInputSD.PerformClick(), DialogResult.OK, ChooseFile(frm.OpenFileDialog, strSend))
+        Assert.Equal("11 22 33", frm.txtSendData.Text.Trim)
         frm.Dispose()
         lst.Dispose()
     End Sub
@@ -94,6 +253,19 @@ Public Class ScreenTests
         Assert.Equal("0030", strMap(3).Trim)
         frm.Dispose()
         lst.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub VersionMenuOpensOneScreenWithTitleAndVersion()
+        Dim frmMain As frmMDIMain = FLNSetupTool.My.MyProject.Forms.frmMDIMain
+        frmMain.Show()
+        frmMain.mnuVersion.PerformClick()
+        frmMain.mnuVersion.PerformClick()
+        Dim frmVer() As mdiVersion = frmMain.MdiChildren.OfType(Of mdiVersion).ToArray
+        Assert.Single(frmVer)
+        Assert.Equal("FL-net Ver3.00 設定ツール", frmVer(0).lblProductName.Text)
+        Assert.Equal("Version 3.0.0.0", frmVer(0).lblVersion.Text)
+        frmVer(0).Dispose()
     End Sub
 
 End Class
