@@ -4,15 +4,23 @@
 <Collection("Nodes")>
 Public Class ScreenTests
 
-    <Fact>
-    Public Sub IOAssignmentWrittenIsReadBack()
-        Dim lst As mdiNodeList = SearchedNodeList()
+    ''' <summary>
+    ''' The IO screen holding slaves 2 and 3, slave 3's OUT block at pOut3.
+    ''' </summary>
+    Private Shared Function IOScreenWithTwoSlaves(ByVal pOut3 As String) As mdiIOAssign
         Dim frm As New mdiIOAssign
         frm.Show()
         frm.dgvIOList.Rows.Clear()
         frm.dgvIOList.Rows.Add(New Object() {False, "2", "10", "1", "4", "0", "1", "4", "100", "2", "0", "2", "10", "16", "100", "128"})
-        frm.dgvIOList.Rows.Add(New Object() {False, "3", "20", "1", "4", "4", "1", "4", "200", "2", "10", "2", "20", "16", "200", "128"})
+        frm.dgvIOList.Rows.Add(New Object() {False, "3", "20", "1", "4", pOut3, "1", "4", "200", "2", "10", "2", "20", "16", "200", "128"})
         frm.dgvIOList.Rows.Add()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub IOAssignmentWrittenIsReadBack()
+        Dim lst As mdiNodeList = SearchedNodeList()
+        Dim frm As mdiIOAssign = IOScreenWithTwoSlaves("4")
         Assert.Contains(MSG_N2001, Answer(Sub() frm.cmdSetup.PerformClick(), DialogResult.Yes))
         frm.dgvIOList.Rows.Clear()
         Answer(Sub() frm.cmdRead.PerformClick())
@@ -25,13 +33,8 @@ Public Class ScreenTests
     <Fact>
     Public Sub IOAssignmentChecksRejectOverlapAndBlocksOutsideTheMaster()
         Dim lst As mdiNodeList = SearchedNodeList()
-        Dim frm As New mdiIOAssign
-        frm.Show()
-        frm.dgvIOList.Rows.Clear()
         'OUT blocks of the two slaves overlap
-        frm.dgvIOList.Rows.Add(New Object() {False, "2", "10", "1", "4", "0", "1", "4", "100", "2", "0", "2", "10", "16", "100", "128"})
-        frm.dgvIOList.Rows.Add(New Object() {False, "3", "20", "1", "4", "2", "1", "4", "200", "2", "10", "2", "20", "16", "200", "128"})
-        frm.dgvIOList.Rows.Add()
+        Dim frm As mdiIOAssign = IOScreenWithTwoSlaves("2")
         Assert.Contains(MSG_E2017, String.Join("", Answer(Sub() frm.cmdSetup.PerformClick(), DialogResult.Yes)))
         'OUT block outside the master's common area 1 (0, 16 words)
         frm.dgvIOList(5, 1).Value = "E"
@@ -93,20 +96,15 @@ Public Class ScreenTests
     <Fact>
     Public Sub IOCsvOutputThenImportGivesTheSameRows()
         Dim lst As mdiNodeList = SearchedNodeList()
-        Dim frm As New mdiIOAssign
-        frm.Show()
-        frm.dgvIOList.Rows.Clear()
-        frm.dgvIOList.Rows.Add(New Object() {False, "2", "10", "1", "4", "0", "1", "4", "100", "2", "0", "2", "10", "16", "100", "128"})
-        frm.dgvIOList.Rows.Add(New Object() {False, "3", "20", "1", "4", "4", "1", "4", "200", "2", "10", "2", "20", "16", "200", "128"})
-        frm.dgvIOList.Rows.Add()
-        Dim strWritten = Enumerable.Range(0, 2).Select(Function(r) String.Join(",", Enumerable.Range(1, 15).Select(Function(c) CStr(frm.dgvIOList(c, r).Value)))).ToList
+        Dim frm As mdiIOAssign = IOScreenWithTwoSlaves("4")
+        Dim Rows = Function() Enumerable.Range(0, 2).Select(Function(r) String.Join(",", Enumerable.Range(1, 15).Select(Function(c) CStr(frm.dgvIOList(c, r).Value)))).ToList
+        Dim strWritten As List(Of String) = Rows()
         Dim strFile As String = TempFile(".CSV")
         Answer(Sub() frm.cmdOutputCSV.PerformClick(), DialogResult.OK, ChooseFile(frm.SaveFileDialog, strFile))
         frm.dgvIOList.Rows.Clear()
         frm.dgvIOList.Rows.Add()
         Answer(Sub() frm.cmdInputCSV.PerformClick(), DialogResult.OK, ChooseFile(frm.OpenFileDialog, strFile))
-        Dim strRead = Enumerable.Range(0, 2).Select(Function(r) String.Join(",", Enumerable.Range(1, 15).Select(Function(c) CStr(frm.dgvIOList(c, r).Value)))).ToList
-        Assert.Equal(strWritten, strRead)
+        Assert.Equal(strWritten, Rows())
         frm.Dispose()
         lst.Dispose()
     End Sub
