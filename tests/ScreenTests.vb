@@ -97,13 +97,16 @@ Public Class ScreenTests
     Public Sub IOCsvOutputThenImportGivesTheSameRows()
         Dim lst As mdiNodeList = SearchedNodeList()
         Dim frm As mdiIOAssign = IOScreenWithTwoSlaves("4")
-        Dim Rows = Function() Enumerable.Range(0, 2).Select(Function(r) String.Join(",", Enumerable.Range(1, 15).Select(Function(c) CStr(frm.dgvIOList(c, r).Value)))).ToList
+        'and a slave that is not listed
+        frm.dgvIOList.Rows.Insert(2, New Object() {False, "200", "30", "1", "4", "8", "1", "4", "300", "2", "20", "2", "", 0, "", 0})
+        Dim Rows = Function() Enumerable.Range(0, 3).Select(Function(r) String.Join(",", Enumerable.Range(1, 15).Select(Function(c) CStr(frm.dgvIOList(c, r).Value)))).ToList
         Dim strWritten As List(Of String) = Rows()
         Dim strFile As String = TempFile(".CSV")
         Answer(Sub() frm.cmdOutputCSV.PerformClick(), DialogResult.OK, ChooseFile(frm.SaveFileDialog, strFile))
         frm.dgvIOList.Rows.Clear()
         frm.dgvIOList.Rows.Add()
-        Answer(Sub() frm.cmdInputCSV.PerformClick(), DialogResult.OK, ChooseFile(frm.OpenFileDialog, strFile))
+        Dim strAsked As String = String.Join("", Answer(Sub() frm.cmdInputCSV.PerformClick(), DialogResult.Yes, ChooseFile(frm.OpenFileDialog, strFile)))
+        Assert.Contains("ｽﾚｰﾌﾞNo.200" & MSG_E2019, strAsked)
         Assert.Equal(strWritten, Rows())
         frm.Dispose()
         lst.Dispose()
