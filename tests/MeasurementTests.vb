@@ -169,4 +169,17 @@ Public Class MeasurementTests
         lst.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub ASilentNodeIsReportedAsFailedAtTheFirstStart()
+        GclsNodeChk = New clsNodeChk
+        GclsNodeChk.AddNode("1", NodesFixture.NET & ".1")
+        GclsNodeChk.AddNode("9", NodesFixture.NET & ".9")
+        Dim strReason As String = String.Empty
+        Dim strNodes() As String = Nothing
+        Assert.NotEqual(0, GclsNodeChk.ChkStartTokenHoldTime(1, strReason, strNodes))
+        Assert.Equal({"9"}, strNodes)
+        Assert.Contains("ﾉｰﾄﾞNo.9", strReason)
+        GclsNodeChk = Nothing
+    End Sub
+
 End Class
