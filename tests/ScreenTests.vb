@@ -31,7 +31,7 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
-    Public Sub IOAssignmentChecksRejectOverlapAndBlocksOutsideTheMaster()
+    Public Sub IOAssignmentChecksRejectTheirCases()
         Dim lst As mdiNodeList = SearchedNodeList()
         'OUT blocks of the two slaves overlap
         Dim frm As mdiIOAssign = IOScreenWithTwoSlaves("2")
@@ -41,6 +41,9 @@ Public Class ScreenTests
         Assert.Contains(MSG_E2013, String.Join("", Answer(Sub() frm.cmdSetup.PerformClick(), DialogResult.Yes)))
         frm.dgvIOList(2, 0).Value = ""
         Assert.Contains("ｽﾚｰﾌﾞNo.2" & MSG_E2001, String.Join("", Answer(Sub() frm.cmdSetup.PerformClick(), DialogResult.Yes)))
+        'area 1 ends at 1FF
+        frm.dgvIOList(2, 0).Value = "200"
+        Assert.StartsWith("IO入力ｱﾄﾞﾚｽが範囲外の値です。", String.Join("", Answer(Sub() frm.cmdSetup.PerformClick(), DialogResult.Yes)))
         frm.Dispose()
         lst.Dispose()
     End Sub
