@@ -250,7 +250,7 @@ Public Class ScreenTests
         Dim lst As mdiNodeList = SearchedNodeList()
         Dim frm As New mdiDispComAssign
         frm.Show()
-        Answer(Sub() frm.GetType.GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty}))
+        Answer(Sub() Raise(frm, "OnActivated"))
         Dim strMap() As String = frm.txtComMem1.Lines
         Assert.Equal("0010 " & String.Concat(Enumerable.Repeat("[ 2 ]", 16)), strMap(1).TrimEnd)
         Assert.Equal("0020 " & String.Concat(Enumerable.Repeat("[ 3 ]", 16)), strMap(2).TrimEnd)
