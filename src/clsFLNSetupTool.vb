@@ -446,7 +446,7 @@ Public Class clsFLNSetupTool
     '' メソッド : 通信オープン
     '-------------------------------------------------------------------------------------
     Public Function Open(ByVal iProtcol As Integer) As Integer
-        ' Returns 0 on success. An existing client of the same kind is closed first; if that Close
+        ' Returns 0 on success. An open client of either kind is closed first; if that Close
         ' fails, no new client is created and Close's code is returned.
         Open = 0
         Try
@@ -455,7 +455,7 @@ Public Class clsFLNSetupTool
                     '----------------------------------------------------------------------------------------
                     '' メンバがnull値か判定　nullなら初期化
                     '----------------------------------------------------------------------------------------
-                    If Not IsNothing(m_UDPClient) Then
+                    If Me.m_ProtcolFlg <> MC_PROTCOL_NON Then
                         Open = Me.Close
                     End If
                     If Open = 0 Then
@@ -467,7 +467,7 @@ Public Class clsFLNSetupTool
                     End If
 
                 Case MC_PROTCOL_TCP
-                    If Not IsNothing(m_TCPClient) Then
+                    If Me.m_ProtcolFlg <> MC_PROTCOL_NON Then
                         Open = Me.Close
                     End If
                     If Open = 0 Then
@@ -743,6 +743,10 @@ Public Class clsFLNSetupTool
                     Me.m_TCPClient.Connect(Me.m_RemoteIpEndPoint)
                 Else '' TCPコネクションがある場合、IPとホスト名が違う場合
                     If eTcpCon = True Then
+                        ' A connected client cannot connect again, so a new one is made for the
+                        ' new device.
+                        Me.m_TCPClient.Close()
+                        Me.m_TCPClient = New TcpClient() With {.SendTimeout = Me.m_Timeout, .ReceiveTimeout = Me.m_Timeout}
                         Me.m_TCPClient.Connect(Me.m_RemoteIpEndPoint)
                     End If
                 End If
@@ -842,7 +846,8 @@ Public Class clsFLNSetupTool
                             i += reErrCd '' 増やす
                         End If
 
-                    Loop While Me.m_NetStream.DataAvailable '' クライアント側の送信が終了するまで繰り返す
+                    ' A reply that comes in parts is read on until the TFL at offset 4 has arrived.
+                    Loop While reErrCd > 0 AndAlso (Me.m_NetStream.DataAvailable OrElse i < 8 OrElse i < System.Net.IPAddress.NetworkToHostOrder(BitConverter.ToInt32(arrResponseBuffer, 4))) '' クライアント側の送信が終了するまで繰り返す
                 Else
                     '' 読込み権限がない 
                     Throw New TCPReadErrException(421, "")

@@ -112,6 +112,7 @@ Public Class clsLog
 
         Catch ex As Exception
             ReturnLineCount = 0
+            FileClose(intFilePath_NO)
         End Try
         Return ReturnLineCount
 
@@ -182,6 +183,11 @@ Public Class clsLog
 
         Catch ex As Exception
             mRtnVal = 9
+            ' The file number is closed on this path too, so that the file is not left open.
+            Try
+                FileClose(intFilePath_NO)
+            Catch
+            End Try
         End Try
 
         Return mRtnVal

@@ -90,11 +90,11 @@ Public Class frmNodeCheck
 
         Try
 
-            '入力チェック
-            intReturnCode = Me.Fnc_ChkCheckStateParam()
             ' strNodeNo gets one element before any call, and the error messages in Finally read
             ' strNodeNo(0).
             ReDim strNodeNo(0)
+            '入力チェック
+            intReturnCode = Me.Fnc_ChkCheckStateParam()
 
             '判定：測定有無
             Select Case cmdCheckStart.Tag

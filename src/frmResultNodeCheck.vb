@@ -461,6 +461,8 @@ Public Class frmResultNodeCheck
 
             ErrCode = 9
             pErrMsg = ex.Message
+            ' The file is closed on this path too, so that it is not left open and locked.
+            Call CloseWriter(tStlmStreamWriter)
         End Try
         Return ErrCode
 

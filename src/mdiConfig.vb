@@ -616,6 +616,8 @@ Public Class mdiConfig
             ' The caller tests only for nonzero.
             intRet = 9
             pErrMsg = ex.Message
+            ' The file is closed on this path too, so that it is not left open and locked.
+            Call CloseWriter(sw)
         End Try
 
         Return intRet
@@ -1319,6 +1321,10 @@ Public Class mdiConfig
             ' This runs on validation errors as well. Calling MouseON and SetEnabledCmd(True) then
             ' is harmless even though they were never turned off.
             If intRChck <> 0 Then
+                If Not (IsNothing(m_FLNSetupTool)) Then
+                    m_FLNSetupTool.Close()          ' FLN終了処理
+                    m_FLNSetupTool = Nothing
+                End If
 
                 'MouseポインタをOFFに
                 Call MouseON()

@@ -82,7 +82,7 @@ Public Class mdiIOAssign
     Private m_TotalSlaveCount As Integer
     Private m_SetNo As Integer
     ''' <summary>
-    ''' 0 while waiting for a reply, 1 on success, otherwise an error code from CmdRecv.
+    ''' 0 while waiting for a reply, 1 on success, otherwise an error code from CmdRecv or FormClosing.
     ''' </summary>
     Private m_RecvFlg As Integer
     ''' <summary>
@@ -116,8 +116,8 @@ Public Class mdiIOAssign
     End Sub
 
     ''' <summary>
-    ''' m_FLNSetupTool is set only while a read or write is running. Yes closes the connection and
-    ''' clears GboolExecFlg; No cancels the close.
+    ''' m_FLNSetupTool is set only while a read or write is running. Yes closes the connection,
+    ''' clears GboolExecFlg and ends the wait; No cancels the close.
     ''' </summary>
     Private Sub mdiIOAssign_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim subName As String = "mdiIOAssign_FormClosing"
@@ -132,6 +132,9 @@ Public Class mdiIOAssign
                 m_FLNSetupTool.Close()
                 m_FLNSetupTool = Nothing
                 GboolExecFlg = False
+                ' No reply reaches CmdRecv any more, so the read or write waiting on m_RecvFlg is
+                ' ended here as an error.
+                m_RecvFlg = 10001
             Else
                 'キャンセル
                 e.Cancel = True
@@ -784,8 +787,8 @@ Public Class mdiIOAssign
                                 Throw New IO_SetCommnadErrException(rtn, setMsg)
                             End If
 
-                            ' This loop has no timeout of its own and ends only when CmdRecv sets
-                            ' m_RecvFlg. DoEvents keeps the form responsive meanwhile. The command
+                            ' This loop has no timeout of its own and ends only when CmdRecv, or a
+                            ' close of the screen, sets m_RecvFlg. DoEvents keeps the form responsive meanwhile. The command
                             ' buttons and cmdClose are disabled, so no other command can start
                             ' during the wait.
                             While m_RecvFlg = 0
@@ -906,9 +909,8 @@ Public Class mdiIOAssign
             errSeq = 10001
             setMsg = ex.Message
             GclsLogOutput.WriteLogString(2, cModuleName + "." + subName + " " + setMsg)
-            ' This path throws a new exception after Finally has run, so the exception leaves the
-            ' click handler.
-            Throw New IO_SetCommnadErrException(CType(rtn + MC_DATA_NOTHING, Integer), "")
+            ' Exit Sub still runs Finally, which shows the 10001 message.
+            Exit Sub
         Finally
             '見た目、二度押し防止
             MouseON()
@@ -1402,6 +1404,8 @@ Public Class mdiIOAssign
         Catch ex As System.Exception
             rtn = 9
             pErrMsg = ex.Message
+            ' The file is closed on this path too, so that it is not left open and locked.
+            Call CloseWriter(sw)
         End Try
 
         Return rtn

@@ -345,6 +345,7 @@ Public Class mdiNodeList
         ' This is opened from Finally, and only when intResult is 0.
         Dim frmNodeCheck As New frmNodeCheck
         frmNodeCheck.ShowDialog()
+        frmNodeCheck.Dispose()
       Else
 
         '実行中止時
@@ -656,6 +657,7 @@ Public Class mdiNodeList
         Else
           chkMyNetwork.Checked = False
         End If
+        frmNewIP.Dispose()
 
       End If
 
@@ -1262,6 +1264,8 @@ Public Class mdiNodeList
     Catch ex As Exception
       intResult = 9
       pErrMsg = ex.Message
+      ' The file is closed on this path too, so that it is not left open and locked.
+      Call CloseWriter(sw)
 
     End Try
 

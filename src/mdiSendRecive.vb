@@ -71,7 +71,7 @@ Public Class mdiSendRecive
         Dim FncName As String = "mdiSendRecive_FormClosing"
         ' m_FLNSetupTool is set only from a send until CmdRecv or a failed send releases it, so
         ' this question appears only while a reply is awaited. Answering Yes closes the link and
-        ' clears GboolExecFlg.
+        ' clears GboolExecFlg; No cancels the close.
         If Not IsNothing(m_FLNSetupTool) Then
             'メッセージ設定
             Dim bufMsg As String = "汎用ｺﾏﾝﾄﾞ送受信中です。通信を終了し画面を閉じますか？"
@@ -84,6 +84,8 @@ Public Class mdiSendRecive
                 Me.m_FLNSetupTool.Close()
                 Me.m_FLNSetupTool = Nothing
                 GboolExecFlg = False
+            Else
+                e.Cancel = True
             End If
             '===============================================
         End If
@@ -534,6 +536,7 @@ Public Class mdiSendRecive
         Catch ex As Exception
             Result = 10001
             WkstrLog = ex.Message
+            GclsLogOutput.WriteLogString(2, "mdiSendRecive." & FncName & " " & WkstrLog)
 
         Finally
             ' Cleanup happens only on failure. A successful send returns with the controls still
@@ -905,6 +908,8 @@ Public Class mdiSendRecive
         Catch ex As Exception
             ErrCode = 9
             pErrMsg = ex.Message
+            ' The file is closed on this path too, so that it is not left open and locked.
+            Call CloseWriter(fs)
         End Try
 
         Return ErrCode
@@ -936,6 +941,8 @@ Public Class mdiSendRecive
         Catch ex As Exception
             ErrCode = 9
             pErrMsg = ex.Message
+            ' The file is closed on this path too, so that it is not left open and locked.
+            Call CloseWriter(fs)
         End Try
 
         Return ErrCode

@@ -291,7 +291,7 @@ Friend Module mdlConst
     Public Const MSG_E5103 As String = "ｺﾓﾝ1ｻｲｽﾞが範囲外の値です。" & vbNewLine _
                                        & "0～512の範囲で入力してください。"
     Public Const MSG_E5104 As String = "ｺﾓﾝ2ｱﾄﾞﾚｽが範囲外の値です。" & vbNewLine _
-                                       & "16進値0～1FFの範囲で入力してください。"
+                                       & "16進値0～1FFFの範囲で入力してください。"
     Public Const MSG_E5105 As String = "ｺﾓﾝ2ｻｲｽﾞが範囲外の値です。" & vbNewLine _
                                        & "0～8192の範囲で入力してください。"
     Public Const MSG_E5106 As String = "ﾄｰｸﾝ監視時間が範囲外の値です。" & vbNewLine _

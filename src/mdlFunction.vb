@@ -27,6 +27,18 @@ Module mdlFunction
         End With
     End Sub
 
+    ''' <summary>
+    ''' Closes a file writer that a failed write left open. An error from the close itself is
+    ''' dropped, as the caller already reports the failed write.
+    ''' </summary>
+    Public Sub CloseWriter(ByVal pWriter As IO.StreamWriter)
+        If IsNothing(pWriter) Then Exit Sub
+        Try
+            pWriter.Close()
+        Catch
+        End Try
+    End Sub
+
     'ﾏｳｽｶｰｿﾙを元に戻す
     Public Sub MouseON()
         Cursor.Current = Cursors.Default

@@ -162,10 +162,15 @@ Public Class MeasurementTests
                 frm.txtChkCycle.Text = ""
                 frm.txtChkCount.Text = "101"
                 strMsgs.AddRange(Answer(Sub() Raise(frm.txtChkCount, "OnLeave")))
-                frm.txtChkCount.Text = ""
+                'a cycle left non-numeric after its message
+                frm.chkTokenTime.Checked = True
+                frm.txtChkCycle.Text = "a" : frm.txtChkCount.Text = "1"
+                strMsgs.AddRange(Answer(Sub() frm.cmdCheckStart.PerformClick()))
+                frm.txtChkCycle.Text = "" : frm.txtChkCount.Text = ""
                 frm.cmdClose.PerformClick()
             End Sub)
-        Assert.Equal({MSG_E3001, MSG_E3002, MSG_E3101, MSG_E3102}, strMsgs.Select(Function(s) s.Replace(vbCrLf, vbNewLine)))
+        Assert.Equal({MSG_E3001, MSG_E3002, MSG_E3101, MSG_E3102}, strMsgs.Take(4).Select(Function(s) s.Replace(vbCrLf, vbNewLine)))
+        Assert.Contains(MSG_E0001.Substring(0, 10), strMsgs(4))
         lst.Dispose()
     End Sub
 

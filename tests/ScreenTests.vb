@@ -27,6 +27,26 @@ Public Class ScreenTests
         Assert.Equal({"2", "3"}, {CStr(frm.dgvIOList(1, 0).Value), CStr(frm.dgvIOList(1, 1).Value)})
         Assert.Equal("200", CStr(frm.dgvIOList(8, 1).Value))
         frm.Dispose()
+        'the master stops answering: closing the screen during the wait, answering Yes, ends it
+        Dim silent As New Net.Sockets.UdpClient(New Net.IPEndPoint(Net.IPAddress.Parse(NodesFixture.NET & ".9"), 55004))
+        GclsNodeList.IPAdressA(0) = NodesFixture.NET & ".9"
+        GAppSetting.intResTimeOut = 3000
+        frm = New mdiIOAssign
+        frm.Show()
+        Dim intTicks As Integer = 0
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 intTicks += 1
+                                 If intTicks = 1 Then frm.Close()
+                                 'a wait that does not end is let go after 5 s, and fails below
+                                 If intTicks = 50 Then GetType(mdiIOAssign).GetField("m_RecvFlg", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(frm, 999)
+                             End Sub
+        tmr.Start()
+        Answer(Sub() frm.cmdRead.PerformClick(), DialogResult.Yes)
+        tmr.Dispose()
+        silent.Close()
+        Assert.True(frm.IsDisposed)
+        Assert.InRange(intTicks, 1, 49)
         lst.Dispose()
     End Sub
 
@@ -199,6 +219,16 @@ Public Class ScreenTests
         frm.txtSendData.Text = "AA BB CC"
         Answer(Sub() frm.cmdSend.PerformClick())
         Assert.Contains(vbLf & "AA BB CC ", frm.txtReciveData.Text.ToUpper)
+        'the node stops answering: closing the screen during the wait, answering No, keeps it
+        Dim silent As New Net.Sockets.UdpClient(New Net.IPEndPoint(Net.IPAddress.Parse(NodesFixture.NET & ".9"), 55004))
+        GclsNodeList.IPAdressA(2) = NodesFixture.NET & ".9"
+        frm.cboNodeNo.SelectedIndex = 2
+        Answer(Sub()
+                   frm.cmdSend.PerformClick()
+                   frm.Close()
+               End Sub, DialogResult.No)
+        silent.Close()
+        Assert.False(frm.IsDisposed)
         frm.Dispose()
         lst.Dispose()
     End Sub
