@@ -82,7 +82,8 @@ Public Class mdiIOAssign
     Private m_TotalSlaveCount As Integer
     Private m_SetNo As Integer
     ''' <summary>
-    ''' 0 while waiting for a reply, 1 on success, otherwise an error code from CmdRecv or FormClosing.
+    ''' 0 while waiting for a reply, 1 on success, otherwise an error code from CmdRecv or
+    ''' FormClosing.
     ''' </summary>
     Private m_RecvFlg As Integer
     ''' <summary>
@@ -788,9 +789,9 @@ Public Class mdiIOAssign
                             End If
 
                             ' This loop has no timeout of its own and ends only when CmdRecv, or a
-                            ' close of the screen, sets m_RecvFlg. DoEvents keeps the form responsive meanwhile. The command
-                            ' buttons and cmdClose are disabled, so no other command can start
-                            ' during the wait.
+                            ' close of the screen, sets m_RecvFlg. DoEvents keeps the form
+                            ' responsive meanwhile. The command buttons and cmdClose are disabled,
+                            ' so no other command can start during the wait.
                             While m_RecvFlg = 0
                                 Threading.Thread.Sleep(10)
                                 Application.DoEvents()

@@ -170,7 +170,7 @@ Public Class MeasurementTests
                 frm.cmdClose.PerformClick()
             End Sub)
         Assert.Equal({MSG_E3001, MSG_E3002, MSG_E3101, MSG_E3102}, strMsgs.Take(4).Select(Function(s) s.Replace(vbCrLf, vbNewLine)))
-        Assert.Contains(MSG_E0001.Substring(0, 10), strMsgs(4))
+        Assert.Contains(MSG_E0001, strMsgs(4))
         lst.Dispose()
     End Sub
 

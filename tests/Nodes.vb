@@ -111,6 +111,15 @@ Public Module Ui
                End Sub
     End Function
 
+    ''' <summary>
+    ''' Points the found node pIndex at NET.9, where the returned socket takes its requests and
+    ''' never answers, as a node that stops answering after the search.
+    ''' </summary>
+    Public Function SilentNode(ByVal pIndex As Integer) As Net.Sockets.UdpClient
+        GclsNodeList.IPAdressA(pIndex) = NodesFixture.NET & ".9"
+        Return New Net.Sockets.UdpClient(New Net.IPEndPoint(Net.IPAddress.Parse(NodesFixture.NET & ".9"), 55004))
+    End Function
+
     Public Function TempFile(ByVal pExt As String) As String
         Return IO.Path.Combine(IO.Path.GetTempPath, Guid.NewGuid.ToString("N") & pExt)
     End Function

@@ -28,8 +28,7 @@ Public Class ScreenTests
         Assert.Equal("200", CStr(frm.dgvIOList(8, 1).Value))
         frm.Dispose()
         'the master stops answering: closing the screen during the wait, answering Yes, ends it
-        Dim silent As New Net.Sockets.UdpClient(New Net.IPEndPoint(Net.IPAddress.Parse(NodesFixture.NET & ".9"), 55004))
-        GclsNodeList.IPAdressA(0) = NodesFixture.NET & ".9"
+        Dim silent As Net.Sockets.UdpClient = SilentNode(0)
         GAppSetting.intResTimeOut = 3000
         frm = New mdiIOAssign
         frm.Show()
@@ -220,8 +219,7 @@ Public Class ScreenTests
         Answer(Sub() frm.cmdSend.PerformClick())
         Assert.Contains(vbLf & "AA BB CC ", frm.txtReciveData.Text.ToUpper)
         'the node stops answering: closing the screen during the wait, answering No, keeps it
-        Dim silent As New Net.Sockets.UdpClient(New Net.IPEndPoint(Net.IPAddress.Parse(NodesFixture.NET & ".9"), 55004))
-        GclsNodeList.IPAdressA(2) = NodesFixture.NET & ".9"
+        Dim silent As Net.Sockets.UdpClient = SilentNode(2)
         frm.cboNodeNo.SelectedIndex = 2
         Answer(Sub()
                    frm.cmdSend.PerformClick()
