@@ -856,7 +856,7 @@ Public Class mdiConfig
             Call SetEnabledCmd(False)
 
             ' 引数の設定
-            m_CommandCd = CInt("65027")                  'ｺﾏﾝﾄﾞｺｰﾄﾞｾｯﾄ
+            m_CommandCd = CInt(CMD_S27)                  'ｺﾏﾝﾄﾞｺｰﾄﾞｾｯﾄ
             intResTimeOut = GAppSetting.intResTimeOut    'ﾀｲﾑｱｳﾄ
             intRecNum = 0                                'ﾚﾎﾟｰﾄ受信件数
             intReqNum = 0                                'ｺﾏﾝﾄﾞ応答件数
@@ -1122,7 +1122,7 @@ Public Class mdiConfig
 
                 ' 引数の設定
 
-                m_CommandCd = CInt("65024")                  'ｺﾏﾝﾄﾞｺｰﾄﾞｾｯﾄ
+                m_CommandCd = CInt(CMD_S24)                  'ｺﾏﾝﾄﾞｺｰﾄﾞｾｯﾄ
                 intResTimeOut = GAppSetting.intResTimeOut    'ﾀｲﾑｱｳﾄ
                 intRecNum = 0                                'ﾚﾎﾟｰﾄ受信件数
                 intReqNum = 0                                'ｺﾏﾝﾄﾞ応答件数
@@ -1481,7 +1481,7 @@ Public Class mdiConfig
                 If m_clsDataFormat.RecH_M_RLT = 0 Then
 
                     Select Case e.CommandCd
-                        Case CInt("65024")          'ｺﾝﾌｨｷﾞｭﾚｰｼｮﾝ設定応答
+                        Case CInt(CMD_S24)          'ｺﾝﾌｨｷﾞｭﾚｰｼｮﾝ設定応答
                             '****************************************************************
                             '受信データの値を画面に設定する
                             '****************************************************************
@@ -1508,7 +1508,7 @@ Public Class mdiConfig
                             ErrMsg = "ｺﾝﾌｨｷﾞｭﾚｰｼｮﾝ設定が成功しました。"
 
                             intWklng = MsgBoxStyle.Information
-                        Case CInt("65027")          'ｺﾝﾌｨｷﾞｭﾚｰｼｮﾝ読込応答
+                        Case CInt(CMD_S27)          'ｺﾝﾌｨｷﾞｭﾚｰｼｮﾝ読込応答
                             '****************************************************************
                             '受信データの値を画面に設定する
                             '****************************************************************
@@ -1636,16 +1636,16 @@ Public Class mdiConfig
             ' start entry written by the button that sent it.
             If intRet = 0 Then
                 Select Case e.CommandCd
-                    Case CInt("65024")
+                    Case CInt(CMD_S24)
                         Call GclsLogOutput.WriteLogString(1, C_LOGMSG_SET_OK)
-                    Case CInt("65027")
+                    Case CInt(CMD_S27)
                         Call GclsLogOutput.WriteLogString(1, C_LOGMSG_READ_OK)
                 End Select
             Else
                 Select Case e.CommandCd
-                    Case CInt("65024")
+                    Case CInt(CMD_S24)
                         Call GclsLogOutput.WriteLogString(1, C_LOGMSG_SET_NG)
-                    Case CInt("65027")
+                    Case CInt(CMD_S27)
                         Call GclsLogOutput.WriteLogString(1, C_LOGMSG_READ_NG)
                 End Select
 

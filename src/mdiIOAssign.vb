@@ -724,7 +724,7 @@ Public Class mdiIOAssign
             If errSeq = 0 Then
                 ' The string is converted to Integer on assignment, and CmdRecv compares each
                 ' reply against this value.
-                m_CommandCd = "65018"
+                m_CommandCd = CMD_S18
                 TimeoutTime = GAppSetting.intResTimeOut
                 MaxRetryCount = 0
                 RetryCount = 0
@@ -1077,7 +1077,7 @@ Public Class mdiIOAssign
             cmdClose.Enabled = False
 
             'ｺﾏﾝﾄﾞ実行準備
-            m_CommandCd = "65019"
+            m_CommandCd = CMD_S19
             TimeoutTime = GAppSetting.intResTimeOut
             MaxRetryCount = 0
             RetryCount = 0
@@ -1978,7 +1978,7 @@ Public Class mdiIOAssign
                     Select Case e.CommandCd
                         ' The Case labels are converted from the same strings that are assigned to
                         ' m_CommandCd, so the two must change together.
-                        Case CType("65018", Integer)
+                        Case CType(CMD_S18, Integer)
                             If Not IsNothing(RecvDataBody) Then
                                 m_clsDataFormat.RspData = RecvDataBody
 
@@ -1995,7 +1995,7 @@ Public Class mdiIOAssign
                                 ' Return still runs Finally, which leaves m_RecvFlg at 1.
                                 Return
                             End If
-                        Case CType("65019", Integer)
+                        Case CType(CMD_S19, Integer)
                             If Not IsNothing(RecvDataBody) Then
                                 m_clsDataFormat.RspData = RecvDataBody
                                 'ｽﾚｰﾌﾞがない場合エラーコードにデータなしを出す

@@ -1441,7 +1441,7 @@ Public Class mdiNodeList
 
     Try
       'コマンドコードの決定
-      m_CommandCd = CInt("65028")
+      m_CommandCd = CInt(CMD_S28)
 
       'オプションパラメータの設定
       intTimeOut = GAppSetting.intResTimeOut
@@ -1613,7 +1613,7 @@ Public Class mdiNodeList
         '***************************
 
         '★コマンドコード判定
-        If e.CommandCd <> CInt("65028") Then
+        If e.CommandCd <> CInt(CMD_S28) Then
           Throw New CommandRecvErrException(4, "ﾄﾗﾝｻﾞｸｼｮﾝｺｰﾄﾞが不一致")
         End If
 

@@ -703,97 +703,97 @@ Public Class mdiSendRecive
             Select Case wkLoop
 
                 Case 0 'バイトブロックリード
-                    m_TransCommandList(wkLoop).strSendCommand = "65003"
-                    m_TransCommandList(wkLoop).strRecCommand = "65203"
-                    m_TransCommandList(wkLoop).strCommandName = "バイトブロックリード"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S03
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R03
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME03
                 Case 1 'バイトブロックライト
-                    m_TransCommandList(wkLoop).strSendCommand = "65004"
-                    m_TransCommandList(wkLoop).strRecCommand = "65204"
-                    m_TransCommandList(wkLoop).strCommandName = "バイトブロックライト"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S04
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R04
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME04
                 Case 2 'ワードブロックリード
-                    m_TransCommandList(wkLoop).strSendCommand = "65005"
-                    m_TransCommandList(wkLoop).strRecCommand = "65205"
-                    m_TransCommandList(wkLoop).strCommandName = "ワードブロックリード"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S05
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R05
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME05
                 Case 3 'ワードブロックライト
-                    m_TransCommandList(wkLoop).strSendCommand = "65006"
-                    m_TransCommandList(wkLoop).strRecCommand = "65206"
-                    m_TransCommandList(wkLoop).strCommandName = "ワードブロックライト"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S06
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R06
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME06
                 Case 4 'ネットワークパラメータリード
-                    m_TransCommandList(wkLoop).strSendCommand = "65007"
-                    m_TransCommandList(wkLoop).strRecCommand = "65207"
-                    m_TransCommandList(wkLoop).strCommandName = "ネットワークパラメータリード"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S07
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R07
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME07
                 Case 5 'ネットワークパラメータライト
-                    m_TransCommandList(wkLoop).strSendCommand = "65008"
-                    m_TransCommandList(wkLoop).strRecCommand = "65208"
-                    m_TransCommandList(wkLoop).strCommandName = "ネットワークパラメータライト"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S08
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R08
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME08
                 Case 6 '停止指令
-                    m_TransCommandList(wkLoop).strSendCommand = "65009"
-                    m_TransCommandList(wkLoop).strRecCommand = "65209"
-                    m_TransCommandList(wkLoop).strCommandName = "停止指令"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S09
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R09
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME09
                 Case 7 '運転指令
-                    m_TransCommandList(wkLoop).strSendCommand = "65010"
-                    m_TransCommandList(wkLoop).strRecCommand = "65210"
-                    m_TransCommandList(wkLoop).strCommandName = "運転指令"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S10
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R10
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME10
                 Case 8 'プロファイルリード
-                    m_TransCommandList(wkLoop).strSendCommand = "65011"
-                    m_TransCommandList(wkLoop).strRecCommand = "65211"
-                    m_TransCommandList(wkLoop).strCommandName = "プロファイルリード"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S11
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R11
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME11
                 Case 9 'ログデータリード
-                    m_TransCommandList(wkLoop).strSendCommand = "65013"
-                    m_TransCommandList(wkLoop).strRecCommand = "65213"
-                    m_TransCommandList(wkLoop).strCommandName = "ログデータリード"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S13
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R13
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME13
                 Case 10 'ログデータクリア
-                    m_TransCommandList(wkLoop).strSendCommand = "65014"
-                    m_TransCommandList(wkLoop).strRecCommand = "65214"
-                    m_TransCommandList(wkLoop).strCommandName = "ログデータクリア"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S14
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R14
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME14
                 Case 11 'メッセージ折返し
-                    m_TransCommandList(wkLoop).strSendCommand = "65015"
-                    m_TransCommandList(wkLoop).strRecCommand = "65215"
-                    m_TransCommandList(wkLoop).strCommandName = "メッセージ折返し"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S15
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R15
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME15
                 Case 12 'ＩＯ割付設定
-                    m_TransCommandList(wkLoop).strSendCommand = "65018"
-                    m_TransCommandList(wkLoop).strRecCommand = "65218"
-                    m_TransCommandList(wkLoop).strCommandName = "ＩＯ割付設定"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S18
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R18
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME18
                 Case 13 'ＩＯ割付読み出し
-                    m_TransCommandList(wkLoop).strSendCommand = "65019"
-                    m_TransCommandList(wkLoop).strRecCommand = "65219"
-                    m_TransCommandList(wkLoop).strCommandName = "ＩＯ割付読み出し"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S19
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R19
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME19
                 Case 14 'トークン保持時間測定開始
-                    m_TransCommandList(wkLoop).strSendCommand = "65020"
-                    m_TransCommandList(wkLoop).strRecCommand = "65220"
-                    m_TransCommandList(wkLoop).strCommandName = "トークン保持時間測定開始"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S20
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R20
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME20
                 Case 15 'トークン保持時間測定終了
-                    m_TransCommandList(wkLoop).strSendCommand = "65021"
-                    m_TransCommandList(wkLoop).strRecCommand = "65221"
-                    m_TransCommandList(wkLoop).strCommandName = "トークン保持時間測定終了"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S21
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R21
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME21
                 Case 16 '汎用通信データ送信元ログ測定開始
-                    m_TransCommandList(wkLoop).strSendCommand = "65022"
-                    m_TransCommandList(wkLoop).strRecCommand = "65222"
-                    m_TransCommandList(wkLoop).strCommandName = "汎用通信データ送信元ログ測定開始"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S22
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R22
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME22
                 Case 17 '汎用通信データ送信元ログ測定終了
-                    m_TransCommandList(wkLoop).strSendCommand = "65023"
-                    m_TransCommandList(wkLoop).strRecCommand = "65223"
-                    m_TransCommandList(wkLoop).strCommandName = "汎用通信データ送信元ログ測定終了"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S23
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R23
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME23
                 Case 18 'コンフィギュレーション用パラメータ設定
-                    m_TransCommandList(wkLoop).strSendCommand = "65024"
-                    m_TransCommandList(wkLoop).strRecCommand = "65224"
-                    m_TransCommandList(wkLoop).strCommandName = "コンフィギュレーション用パラメータ設定"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S24
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R24
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME24
                 Case 19 '参加ノード管理情報パラメータ読出し
-                    m_TransCommandList(wkLoop).strSendCommand = "65025"
-                    m_TransCommandList(wkLoop).strRecCommand = "65225"
-                    m_TransCommandList(wkLoop).strCommandName = "参加ノード管理情報パラメータ読出し"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S25
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R25
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME25
                 Case 20 '自ノード管理情報パラメータ読出し
-                    m_TransCommandList(wkLoop).strSendCommand = "65026"
-                    m_TransCommandList(wkLoop).strRecCommand = "65226"
-                    m_TransCommandList(wkLoop).strCommandName = "自ノード管理情報パラメータ読出し"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S26
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R26
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME26
                 Case 21 '自ノード設定情報パラメータ読出し
-                    m_TransCommandList(wkLoop).strSendCommand = "65027"
-                    m_TransCommandList(wkLoop).strRecCommand = "65227"
-                    m_TransCommandList(wkLoop).strCommandName = "自ノード設定情報パラメータ読出し"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S27
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R27
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME27
                 Case 22 'ノードリセット
-                    m_TransCommandList(wkLoop).strSendCommand = "65028"
-                    m_TransCommandList(wkLoop).strRecCommand = "65228"
-                    m_TransCommandList(wkLoop).strCommandName = "ノードリセット"
+                    m_TransCommandList(wkLoop).strSendCommand = CMD_S28
+                    m_TransCommandList(wkLoop).strRecCommand = CMD_R28
+                    m_TransCommandList(wkLoop).strCommandName = CMD_NAME28
 
             End Select
         Next
