@@ -91,13 +91,13 @@ Public Class frmSelectNode
         Me.lstNodeList.Items.Clear()
 
         For intCnt = 0 To GclsNodeList.NodeListCountA - 1
-            mstcNodeInfo(intCnt).strNodeNo = CStr(GclsNodeList.NodeNoA(intCnt))
+            mstcNodeInfo(intCnt).strNodeNo = GclsNodeList.NodeNoA(intCnt)
             ' ノードリストから取得した情報を格納
-            mstcNodeInfo(intCnt).strCom1Adress = CStr(GclsNodeList.Com1AdressA(intCnt))
-            mstcNodeInfo(intCnt).intCom1Size = CInt(GclsNodeList.Com1SizeA(intCnt))
+            mstcNodeInfo(intCnt).strCom1Adress = GclsNodeList.Com1AdressA(intCnt)
+            mstcNodeInfo(intCnt).intCom1Size = GclsNodeList.Com1SizeA(intCnt)
 
-            mstcNodeInfo(intCnt).strCom2Adress = CStr(GclsNodeList.Com2AdressA(intCnt))
-            mstcNodeInfo(intCnt).intCom2Size = CInt(GclsNodeList.Com2SizeA(intCnt))
+            mstcNodeInfo(intCnt).strCom2Adress = GclsNodeList.Com2AdressA(intCnt)
+            mstcNodeInfo(intCnt).intCom2Size = GclsNodeList.Com2SizeA(intCnt)
 
             Me.lstNodeList.Items.Add(mstcNodeInfo(intCnt).strNodeNo)
         Next intCnt

@@ -423,7 +423,7 @@ Public Class mdiDispComAssign
                     ' When nodes overlap, the first node in the list keeps the cell and later
                     ' nodes are ignored. For example, address "1A3" is 419, which is row 26,
                     ' column 3.
-                    If m_hByteComMem1(nRow_Index, nCol_Index) = CByte(0) Then
+                    If m_hByteComMem1(nRow_Index, nCol_Index) = 0 Then
                         ' ノード№を設定
                         m_hByteComMem1(nRow_Index, nCol_Index) = CByte(strNodeNo)
                     End If
@@ -443,7 +443,7 @@ Public Class mdiDispComAssign
                     ' An address beyond the grid (above 1FF for area 1, above 1FFF for area 2) or
                     ' a node number that is not numeric or above 255 throws, and cells already set
                     ' stay set.
-                    If m_hByteComMem2(nRow_Index, nCol_Index) = CByte(0) Then
+                    If m_hByteComMem2(nRow_Index, nCol_Index) = 0 Then
                         ' ノード№を設定
                         m_hByteComMem2(nRow_Index, nCol_Index) = CByte(strNodeNo)
                     End If

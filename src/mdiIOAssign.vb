@@ -230,7 +230,7 @@ Public Class mdiIOAssign
                             If dgvIOList.Item(COL_SELECT_SNODE, i).Value = True Then
                                 ' Sixteen values in COL_ order. The sizes are Integer 0, so the
                                 ' size cells start out numeric.
-                                Dim row As Object() = New Object(15) {False, NewNodeNo, "", "", CInt(0), "", "", CInt(0),
+                                Dim row As Object() = New Object(15) {False, NewNodeNo, "", "", 0, "", "", 0,
                                     "", "", "", "", NewCom1Adress, NewCom1Size, NewCom2Adress, NewCom2Size}
                                 ' Inserting at i pushes the checked row down by one, and that row
                                 ' stays checked.
@@ -743,7 +743,7 @@ Public Class mdiIOAssign
                         ' slaves plus the blank row), 3000 * 5 * 2 / 1000 = 30. A result above
                         ' 65535 makes CUShort throw.
                         m_LockTimeout = CUShort(Fix(GAppSetting.intResTimeOut * dgvIOList.RowCount * 2 / 1000))
-                        If m_LockTimeout < 1 Then m_LockTimeout = CUShort(1)
+                        If m_LockTimeout < 1 Then m_LockTimeout = 1
 
                         For i = 0 To dgvIOList.RowCount - 2 '一覧の(行数-1)分、最後が未入力の空行のため-2
                             'ﾃﾞｰﾀをPOST方式で送る直前にセット
@@ -812,7 +812,7 @@ Public Class mdiIOAssign
                         ' Same rule as the batch path. With only the blank row, RowCount is 1, so
                         ' a reply timeout below 500 truncates to 0 and is raised to 1.
                         m_LockTimeout = CUShort(Fix(GAppSetting.intResTimeOut * dgvIOList.RowCount * 2 / 1000))
-                        If m_LockTimeout < 1 Then m_LockTimeout = CUShort(1)
+                        If m_LockTimeout < 1 Then m_LockTimeout = 1
 
                         SendData = Nothing
                         rtn = Fnc_SetCmdData(0, SendData)
@@ -864,7 +864,7 @@ Public Class mdiIOAssign
                     GclsLogOutput.WriteLogString(2, cModuleName + "." + subName + " ｺｰﾄﾞ=001:ｼｽﾃﾑｴﾗｰ ﾎﾟｰﾄｵｰﾌﾟﾝ失敗")
                     ' Open's result is offset by MC_DATA_NOTHING. An Open result of 1 gives 101,
                     ' the port open failure case below.
-                    Throw New IO_SetCommnadErrException(CType(rtn + MC_DATA_NOTHING, Integer), "")
+                    Throw New IO_SetCommnadErrException(rtn + MC_DATA_NOTHING, "")
                 End If
             End If
         Catch ioex As IO_SetCommnadErrException
@@ -1251,7 +1251,7 @@ Public Class mdiIOAssign
                 End Select
 
                 GclsLogOutput.WriteLogString(1, C_LOGMSG_READ_NG)
-                Fnc_DspMsgBox("", CInt(ErrDspStyle), ErrMsg, "", "", Me.Text)
+                Fnc_DspMsgBox("", ErrDspStyle, ErrMsg, "", "", Me.Text)
             End If
 
             GboolExecFlg = False
@@ -1500,7 +1500,7 @@ Public Class mdiIOAssign
 
                 GclsLogOutput.WriteLogString(1, C_LOGMSG_INPUT_NG)
                 If Not String.IsNullOrEmpty(DispCaption) Then
-                    Fnc_DspMsgBox("", CInt(ErrDspStyle), DispCaption, "", "", Me.Text)
+                    Fnc_DspMsgBox("", ErrDspStyle, DispCaption, "", "", Me.Text)
                 End If
                 'IO割付一覧初期化
                 Call InitdgvIOList()
@@ -1986,7 +1986,7 @@ Public Class mdiIOAssign
                                 ' up with cases 21 to 25 in the catch. For example, info 4 becomes
                                 ' 24, which is logged as an exclusive lock in progress.
                                 If m_clsDataFormat.CMD218_Result = 2 Then
-                                    Throw New CommandRecvErrException(CInt(20 + CInt(m_clsDataFormat.CMD218_Info)), "")
+                                    Throw New CommandRecvErrException(20 + m_clsDataFormat.CMD218_Info, "")
                                 End If
                                 'ロックID保存
                                 If m_LockID = 0 Then
@@ -2039,12 +2039,12 @@ Public Class mdiIOAssign
                     Return
                 Else
                     'rspｽﾃｰﾀｽが送信成功(00h)以外ならば
-                    Throw New CommandRecvErrException(CType(10 + m_clsDataFormat.RecH_M_RLT, Integer), "")
+                    Throw New CommandRecvErrException(10 + m_clsDataFormat.RecH_M_RLT, "")
                 End If
 
             Else
                 '受信異常
-                Throw New CommandRecvErrException(CType(e.EndCd, Integer), "")
+                Throw New CommandRecvErrException(e.EndCd, "")
             End If
 
         Catch cmdrecv As CommandRecvErrException
