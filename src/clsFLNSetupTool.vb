@@ -172,7 +172,7 @@ Public Class clsFLNSetupTool
             ' ASCII encoding of "FACN" yields exactly the 4 bytes that are copied. A shorter
             ' H_TYPE makes Array.Copy throw, and any extra characters are cut off.
             tByte = System.Text.Encoding.ASCII.GetBytes(H_TYPE)
-            Array.Copy(tByte, 0, outBuffer, 0, 4)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_H_TYPE, GDC_LN_H_TYPE)
             ''-----------------------------------------------------
             '' 全体フレーム数計
             '' Intel系CPUの為、リトルエンディアン変換を行う
@@ -186,7 +186,7 @@ Public Class clsFLNSetupTool
             If BitConverter.IsLittleEndian Then
                 Array.Reverse(tByte)
             End If
-            Array.Copy(tByte, 0, outBuffer, 4, 4)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_TFL, GDC_LN_TFL)
 
             '-----------------------------------------------------
             '' SA1,SA2,SA3
@@ -195,14 +195,14 @@ Public Class clsFLNSetupTool
             tByte(0) = SA1
             tByte(1) = SA2
             tByte(2) = SA3
-            Array.Copy(tByte, 0, outBuffer, 8, 3)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_SA, GDC_LN_SA)
 
             '-----------------------------------------------------
             '' SNA
             '-----------------------------------------------------
             ReDim tByte(1 - 1)
             tByte(0) = SNA
-            Array.Copy(tByte, 0, outBuffer, 11, 1)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_SNA, GDC_LN_SNA)
 
             '-----------------------------------------------------
             '' DA1,DA2,DA3
@@ -211,14 +211,14 @@ Public Class clsFLNSetupTool
             tByte(0) = DA1
             tByte(1) = DA2
             tByte(2) = DA3
-            Array.Copy(tByte, 0, outBuffer, 12, 3)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_DA, GDC_LN_DA)
 
             '-----------------------------------------------------
             '' DNA
             '-----------------------------------------------------
             ReDim tByte(1 - 1)
             tByte(0) = DNA
-            Array.Copy(tByte, 0, outBuffer, 15, 1)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_DNA, GDC_LN_DNA)
 
             ''-----------------------------------------------------
             '' 余裕データ(4バイト)
@@ -227,7 +227,7 @@ Public Class clsFLNSetupTool
             ' V_SEQ is not swapped. Initialize sets it to 0, so its four bytes are the same in
             ' either order.
             tByte = BitConverter.GetBytes(V_SEQ)
-            Array.Copy(tByte, 0, outBuffer, 16, 4)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_V_SEQ, GDC_LN_V_SEQ)
 
             ''-----------------------------------------------------
             'SEQ   
@@ -239,7 +239,7 @@ Public Class clsFLNSetupTool
             If BitConverter.IsLittleEndian Then
                 Array.Reverse(tByte)
             End If
-            Array.Copy(tByte, 0, outBuffer, 20, 4)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_SEQ, GDC_LN_SEQ)
 
             ''-----------------------------------------------------
             'M_CTL1,M_CTL2,M_CTL3,M_CTL4
@@ -249,7 +249,7 @@ Public Class clsFLNSetupTool
             tByte(1) = M_CTL2
             tByte(2) = M_CTL3
             tByte(3) = M_CTL4
-            Array.Copy(tByte, 0, outBuffer, 24, 4)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_M_CTL, GDC_LN_M_CTL)
 
             ''-----------------------------------------------------
             'ULS 
@@ -259,7 +259,7 @@ Public Class clsFLNSetupTool
             If BitConverter.IsLittleEndian Then
                 Array.Reverse(tByte)
             End If
-            Array.Copy(tByte, 0, outBuffer, 28, 2)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_ULS, GDC_LN_ULS)
 
             ''-----------------------------------------------------
             'M_SZ  
@@ -269,7 +269,7 @@ Public Class clsFLNSetupTool
             If BitConverter.IsLittleEndian Then
                 Array.Reverse(tByte)
             End If
-            Array.Copy(tByte, 0, outBuffer, 30, 2)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_M_SZ, GDC_LN_M_SZ)
 
             ''-----------------------------------------------------
             'M_ADD 
@@ -279,7 +279,7 @@ Public Class clsFLNSetupTool
             If BitConverter.IsLittleEndian Then
                 Array.Reverse(tByte)
             End If
-            Array.Copy(tByte, 0, outBuffer, 32, 4)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_M_ADD, GDC_LN_M_ADD)
 
 
             ''-----------------------------------------------------
@@ -287,14 +287,14 @@ Public Class clsFLNSetupTool
             ''-----------------------------------------------------
             ReDim tByte(1 - 1)
             tByte(0) = MFT
-            Array.Copy(tByte, 0, outBuffer, 36, 1)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_MFT, GDC_LN_MFT)
 
             ''-----------------------------------------------------
             'M_RLT  
             ''-----------------------------------------------------
             ReDim tByte(1 - 1)
             tByte(0) = M_RLT
-            Array.Copy(tByte, 0, outBuffer, 37, 1)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_M_RLT, GDC_LN_M_RLT)
 
             ''-----------------------------------------------------
             'RESERVE1  
@@ -303,7 +303,7 @@ Public Class clsFLNSetupTool
             ' RESERVE1 is not swapped either. It is 0 after Initialize, so byte order does not
             ' change the output.
             tByte = BitConverter.GetBytes(RESERVE1)
-            Array.Copy(tByte, 0, outBuffer, 38, 2)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_RESERVE1, GDC_LN_RESERVE1)
 
 
             ''-----------------------------------------------------
@@ -314,7 +314,7 @@ Public Class clsFLNSetupTool
             If BitConverter.IsLittleEndian Then
                 Array.Reverse(tByte)
             End If
-            Array.Copy(tByte, 0, outBuffer, 40, 2)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_TCD, GDC_LN_TCD)
             ''-----------------------------------------------------
             'VER   
             ''-----------------------------------------------------
@@ -323,7 +323,7 @@ Public Class clsFLNSetupTool
             If BitConverter.IsLittleEndian Then
                 Array.Reverse(tByte)
             End If
-            Array.Copy(tByte, 0, outBuffer, 42, 2)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_VER, GDC_LN_VER)
             ''-----------------------------------------------------
             'C_ADD1
             ''-----------------------------------------------------
@@ -332,7 +332,7 @@ Public Class clsFLNSetupTool
             If BitConverter.IsLittleEndian Then
                 Array.Reverse(tByte)
             End If
-            Array.Copy(tByte, 0, outBuffer, 44, 2)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_C_ADD1, GDC_LN_C_ADD1)
             ''-----------------------------------------------------
             'C_SZ1
             ''-----------------------------------------------------
@@ -341,7 +341,7 @@ Public Class clsFLNSetupTool
             If BitConverter.IsLittleEndian Then
                 Array.Reverse(tByte)
             End If
-            Array.Copy(tByte, 0, outBuffer, 46, 2)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_C_SZ1, GDC_LN_C_SZ1)
             ''-----------------------------------------------------
             'C_ADD2
             ''-----------------------------------------------------
@@ -350,7 +350,7 @@ Public Class clsFLNSetupTool
             If BitConverter.IsLittleEndian Then
                 Array.Reverse(tByte)
             End If
-            Array.Copy(tByte, 0, outBuffer, 48, 2)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_C_ADD2, GDC_LN_C_ADD2)
 
             ''-----------------------------------------------------
             'C_SZ2
@@ -360,7 +360,7 @@ Public Class clsFLNSetupTool
             If BitConverter.IsLittleEndian Then
                 Array.Reverse(tByte)
             End If
-            Array.Copy(tByte, 0, outBuffer, 50, 2)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_C_SZ2, GDC_LN_C_SZ2)
 
             ''-----------------------------------------------------
             'MODE
@@ -369,31 +369,31 @@ Public Class clsFLNSetupTool
             ' MODE is not byte-swapped. With the value 131 set by Initialize, a little-endian host
             ' writes 0x83 at offset 52 and 0x00 at offset 53.
             tByte = BitConverter.GetBytes(MODE)
-            Array.Copy(tByte, 0, outBuffer, 52, 2)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_MODE, GDC_LN_MODE)
             ''-----------------------------------------------------
             'P_TYPE
             ''-----------------------------------------------------
             ReDim tByte(1 - 1)
             tByte(0) = P_TYPE
-            Array.Copy(tByte, 0, outBuffer, 54, 1)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_P_TYPE, GDC_LN_P_TYPE)
             ''-----------------------------------------------------
             'PRI 
             ''-----------------------------------------------------
             ReDim tByte(1 - 1)
             tByte(0) = PRI
-            Array.Copy(tByte, 0, outBuffer, 55, 1)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_PRI, GDC_LN_PRI)
             ''-----------------------------------------------------
             'CBN    
             ''-----------------------------------------------------
             ReDim tByte(1 - 1)
             tByte(0) = CBN
-            Array.Copy(tByte, 0, outBuffer, 56, 1)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_CBN, GDC_LN_CBN)
             ''-----------------------------------------------------
             'TBN     
             ''-----------------------------------------------------
             ReDim tByte(1 - 1)
             tByte(0) = TBN
-            Array.Copy(tByte, 0, outBuffer, 57, 1)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_TBN, GDC_LN_TBN)
             ''-----------------------------------------------------
             'BSIZE    
             ''-----------------------------------------------------
@@ -402,21 +402,21 @@ Public Class clsFLNSetupTool
             If BitConverter.IsLittleEndian Then
                 Array.Reverse(tByte)
             End If
-            Array.Copy(tByte, 0, outBuffer, 58, 2)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_BSIZE, GDC_LN_BSIZE)
 
             ''-----------------------------------------------------
             'LKS
             ''-----------------------------------------------------
             ReDim tByte(1 - 1)
             tByte(0) = LKS
-            Array.Copy(tByte, 0, outBuffer, 60, 1)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_LKS, GDC_LN_LKS)
 
             ''-----------------------------------------------------
             'TW
             ''-----------------------------------------------------
             ReDim tByte(1 - 1)
             tByte(0) = TW
-            Array.Copy(tByte, 0, outBuffer, 61, 1)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_TW, GDC_LN_TW)
 
             ''-----------------------------------------------------
             'RCT   
@@ -426,7 +426,7 @@ Public Class clsFLNSetupTool
             If BitConverter.IsLittleEndian Then
                 Array.Reverse(tByte)
             End If
-            Array.Copy(tByte, 0, outBuffer, 62, 2)
+            Array.Copy(tByte, 0, outBuffer, GDC_SP_RCT, GDC_LN_RCT)
 
         End Sub
 
@@ -578,7 +578,7 @@ Public Class clsFLNSetupTool
                 ' TFL counts the header plus the payload: a 10-byte payload gives 64 + 10 = 74. It
                 ' is set even when pbySendData is Nothing, and in that case the payload bytes are
                 ' sent as zeros.
-                pstcHeader.TFL = Convert.ToUInt32(HAEDER_LENGTH * 1 + piSendLength)
+                pstcHeader.TFL = Convert.ToUInt32(HAEDER_LENGTH + piSendLength)
                 pstcHeader.SNA = 0
                 pstcHeader.DNA = Me.m_IPAddress.GetAddressBytes()(3)
 
@@ -807,7 +807,7 @@ Public Class clsFLNSetupTool
     Private Sub ListenerTCP()
 
         ' Replies are read into a fixed buffer of 1024 + 64 = 1088 bytes.
-        Dim arrResponseBuffer(DATA_LENGTH + (HAEDER_LENGTH * 1) - 1) As Byte
+        Dim arrResponseBuffer(DATA_LENGTH + (HAEDER_LENGTH) - 1) As Byte
         Dim tmpRecvResponseBuffer() As Byte = Nothing
         Dim tmpRecvBuffer() As Byte = Nothing
         Dim bufPointer() As Byte = Nothing
@@ -1075,7 +1075,7 @@ Public Class clsFLNSetupTool
                 If remoteEP.Address.Equals(Me.m_IPAddress) Then
                     ' Anything shorter than a full header is dropped. This also keeps the reads at
                     ' offsets 20 and 40 inside the datagram.
-                    If tmpRecvBuffer.Length >= HAEDER_LENGTH * 1 Then
+                    If tmpRecvBuffer.Length >= HAEDER_LENGTH Then
                         ReDim tmpRecvBuffer1(ACK_HAEDER_LENGTH - 1)
                         Array.Copy(tmpRecvBuffer, 0, tmpRecvBuffer1, 0, ACK_HAEDER_LENGTH)
 

@@ -1160,7 +1160,7 @@ Public Class clsNodeChk
 
         'ライブラリ自信が解放するためのバッファは初期化する必要はない
         '----受信応答データ初期化
-        Dim recvHData(63) As Byte
+        Dim recvHData(GC_HEADER_LEN - 1) As Byte
         ' Stays Nothing for replies that have no body.
         Dim recvBData() As Byte = Nothing
 
@@ -1191,26 +1191,26 @@ Public Class clsNodeChk
                 '受信データ解析
                 If Not IsNothing(e.RspData) Then
 
-                    If e.RspData.Length >= 64 Then
+                    If e.RspData.Length >= GC_HEADER_LEN Then
 
                         '受信データヘッダー部格納
-                        System.Array.Copy(e.RspData, 0, recvHData, 0, 64)
+                        System.Array.Copy(e.RspData, 0, recvHData, 0, GC_HEADER_LEN)
                         m_clsDataFormat.RspHData = recvHData
 
                         'レスポンスデータの格納
-                        If e.RspData.Length > 64 Then
+                        If e.RspData.Length > GC_HEADER_LEN Then
 
                             ' The first 64 bytes are the header and the rest is the body. A
                             ' 100-byte response gives a 36-byte body in recvBData(0) to
                             ' recvBData(35); exactly 64 bytes leaves recvBData Nothing; fewer than
                             ' 64 is error 4.
-                            intRecvHLen = e.RspData.Length - 64
+                            intRecvHLen = e.RspData.Length - GC_HEADER_LEN
 
                             '取得データサイズ分、ｴﾘｱを確保
                             ReDim recvBData(intRecvHLen - 1)
 
                             'データ部格納
-                            System.Array.Copy(e.RspData, 64, recvBData, 0, intRecvHLen)
+                            System.Array.Copy(e.RspData, GC_HEADER_LEN, recvBData, 0, intRecvHLen)
                         Else
                             '配列をクリア
                             recvBData = Nothing

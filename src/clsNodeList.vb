@@ -1512,7 +1512,7 @@ Public Class clsNodeList
         ' Each scan thread sets its own element to 0, and this handler sets it to a non-zero
         ' result.
         Dim ByteIpAddress As Byte()                                 'IPAddress
-        Dim RspHData As Byte() = New Byte(63) {}                    '応答ﾃﾞｰﾀ応答ヘッダー部
+        Dim RspHData As Byte() = New Byte(GC_HEADER_LEN - 1) {}                    '応答ﾃﾞｰﾀ応答ヘッダー部
         Dim RspData As Byte() = Nothing                             '応答ﾃﾞｰﾀ応答データ部
         Dim headerlen As Integer = 0
         Dim datalen As Integer = 0
@@ -1574,13 +1574,13 @@ Public Class clsNodeList
                     ' 100-byte reply gives a 64-byte header and 36 bytes of data. An exact 64-byte
                     ' reply leaves RspData Nothing, so the node is not stored even though the
                     ' result is OK. A reply shorter than 64 bytes is error 4.
-                    If e.RspData.Length >= 64 Then
-                        Array.Copy(e.RspData, 0, RspHData, 0, 64)   '応答ﾃﾞｰﾀヘッダーデータ
+                    If e.RspData.Length >= GC_HEADER_LEN Then
+                        Array.Copy(e.RspData, 0, RspHData, 0, GC_HEADER_LEN)   '応答ﾃﾞｰﾀヘッダーデータ
                         mclsDataFormat.RspHData = RspHData          'ﾃﾞｰﾀﾌｫｰﾏｯﾄクラスにセット
-                        If e.RspData.Length > 64 Then
-                            datalen = e.RspData.Length - 64
+                        If e.RspData.Length > GC_HEADER_LEN Then
+                            datalen = e.RspData.Length - GC_HEADER_LEN
                             ReDim RspData(datalen - 1)
-                            Array.Copy(e.RspData, 64, RspData, 0, datalen)  '応答ﾃﾞｰﾀデータ部
+                            Array.Copy(e.RspData, GC_HEADER_LEN, RspData, 0, datalen)  '応答ﾃﾞｰﾀデータ部
                         Else
                             RspData = Nothing
                         End If

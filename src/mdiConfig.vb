@@ -1421,7 +1421,7 @@ Public Class mdiConfig
         'スレッドからのコントロール操作
         System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
 
-        ReDim Buffer(63)
+        ReDim Buffer(GC_HEADER_LEN - 1)
         Recvie_Buf = Nothing
 
         strMsg = String.Empty
@@ -1453,20 +1453,20 @@ Public Class mdiConfig
                 'レスポンースデータ格納ﾁｪｯｸ
                 If (Not IsNothing(e.RspData)) Then
                     'レスポンースデータ長さチェック
-                    If e.RspData.Length >= 64 Then
+                    If e.RspData.Length >= GC_HEADER_LEN Then
                         ' The first 64 bytes are the header and go to RspHData. A response of
                         ' exactly 64 bytes is rejected below because it carries no data part.
                         ' Anything shorter is rejected as too short.
-                        Array.Copy(e.RspData, 0, Buffer, 0, 64)
+                        Array.Copy(e.RspData, 0, Buffer, 0, GC_HEADER_LEN)
                         m_clsDataFormat.RspHData = Buffer
 
 
                         'データ部分のｻｲｽﾞﾁｪｯｸ
-                        If e.RspData.Length > 64 Then
-                            intBLength = e.RspData.Length - 64
+                        If e.RspData.Length > GC_HEADER_LEN Then
+                            intBLength = e.RspData.Length - GC_HEADER_LEN
                             'データ部分のデータ格納
                             ReDim Recvie_Buf((intBLength - 1))
-                            Array.Copy(e.RspData, 64, Recvie_Buf, 0, intBLength)
+                            Array.Copy(e.RspData, GC_HEADER_LEN, Recvie_Buf, 0, intBLength)
                         Else
                             Recvie_Buf = Nothing
                             Throw New CommandRecvErrException(4, "受信ﾃﾞｰﾀ ﾃﾞｰﾀ部分がありません")

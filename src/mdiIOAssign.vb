@@ -589,7 +589,7 @@ Public Class mdiIOAssign
                         CadIOAddress = CStr(dgvIOList(COL_IN_IOADRESS, Idx).Value)
                         ChkIOSize = CInt(dgvIOList(COL_IN_IOSIZE, Idx).Value)
                         ChkAdress = CStr(dgvIOList(COL_IN_STADRESS, Idx).Value)
-                        ChkSize = 16
+                        ChkSize = MC_STS_SIZE
                         ' The last argument is 0 where the messages forbid two blocks to overlap.
                         ' It is 1 where they require a block to lie inside a common memory range.
                         ' A nonzero result means the rule is broken.
@@ -603,7 +603,7 @@ Public Class mdiIOAssign
                         CadIOAddress = CStr(dgvIOList(COL_OUT_IOADRESS, Idx).Value)
                         ChkIOSize = CInt(dgvIOList(COL_OUT_IOSIZE, Idx).Value)
                         ChkAdress = CStr(dgvIOList(COL_OUT_STADRESS, Idx).Value)
-                        ChkSize = 16
+                        ChkSize = MC_STS_SIZE
                         ret = ChkAdressOverlap(CadIOAddress, ChkIOSize, ChkAdress, ChkSize, 0)
                         If ret <> 0 Then
                             errSeq = 12012
@@ -636,13 +636,13 @@ Public Class mdiIOAssign
                     If errSeq = 0 Then
                         If dgvIOList(COL_OUT_STFILED, Idx).Value = 1 Then
                             CadIOAddress = CStr(dgvIOList(COL_OUT_STADRESS, Idx).Value)
-                            ChkIOSize = 16
+                            ChkIOSize = MC_STS_SIZE
                             ChkAdress = lblCommon1Adress.Text
                             ChkSize = CInt(lblCommon1Size.Text)
                             ret = ChkAdressOverlap(CadIOAddress, ChkIOSize, ChkAdress, ChkSize, 1)
                         ElseIf dgvIOList(COL_OUT_STFILED, Idx).Value = 2 Then
                             CadIOAddress = CStr(dgvIOList(COL_OUT_STADRESS, Idx).Value)
-                            ChkIOSize = 16
+                            ChkIOSize = MC_STS_SIZE
                             ChkAdress = lblCommon2Adress.Text
                             ChkSize = CInt(lblCommon2Size.Text)
                             ret = ChkAdressOverlap(CadIOAddress, ChkIOSize, ChkAdress, ChkSize, 1)
@@ -678,13 +678,13 @@ Public Class mdiIOAssign
                             If errSeq = 0 Then
                                 If dgvIOList(COL_IN_STFILED, Idx).Value = 1 Then
                                     CadIOAddress = CStr(dgvIOList(COL_IN_STADRESS, Idx).Value)
-                                    ChkIOSize = 16
+                                    ChkIOSize = MC_STS_SIZE
                                     ChkAdress = CStr(dgvIOList(COL_COM1_ADRESS, Idx).Value)
                                     ChkSize = CInt(LibNumNullChg(dgvIOList(COL_COM1_SIZE, Idx).Value))
                                     ret = ChkAdressOverlap(CadIOAddress, ChkIOSize, ChkAdress, ChkSize, 1)
                                 ElseIf dgvIOList(COL_IN_STFILED, Idx).Value = 2 Then
                                     CadIOAddress = CStr(dgvIOList(COL_IN_STADRESS, Idx).Value)
-                                    ChkIOSize = 16
+                                    ChkIOSize = MC_STS_SIZE
                                     ChkAdress = CStr(dgvIOList(COL_COM2_ADRESS, Idx).Value)
                                     ChkSize = CInt(LibNumNullChg(dgvIOList(COL_COM2_SIZE, Idx).Value))
                                     ret = ChkAdressOverlap(CadIOAddress, ChkIOSize, ChkAdress, ChkSize, 1)
@@ -1669,7 +1669,7 @@ Public Class mdiIOAssign
                     ' status address and the fixed 16.
                     CheckNode = CInt(LibNumNullChg(.Item(COL_OUT_IOFILED, i).Value))
                     Com2Address = CStr(.Item(COL_OUT_STADRESS, i).Value)
-                    Com2Size = CStr(16)
+                    Com2Size = CStr(MC_STS_SIZE)
                     CheckNodeSize = CInt(LibNumNullChg(.Item(COL_OUT_STFILED, i).Value))
                     For i01 = i To .RowCount - 2
                         If Not i = i01 Then
@@ -1680,7 +1680,7 @@ Public Class mdiIOAssign
                             ' number and output status area number.
                             IOSize02Int = CInt(LibNumNullChg(.Item(COL_OUT_IOFILED, i01).Value))
                             Com2Address02 = CStr(.Item(COL_OUT_STADRESS, i01).Value)
-                            Com2Size02 = CStr(16)
+                            Com2Size02 = CStr(MC_STS_SIZE)
                             j = CInt(LibNumNullChg(.Item(COL_OUT_STFILED, i01).Value))
                             If CheckNode = IOSize02Int Then
                                 ret = ChkAdressOverlap(IOAddress, CInt(IOSize), IOAddress02, CInt(IOSize02), 0)
@@ -1901,7 +1901,7 @@ Public Class mdiIOAssign
         Dim rtn As Integer = 0
         Dim ErrDspStyle As Integer
         Dim errMsg As String = String.Empty, errLogMsg As String = String.Empty 'メッセージダイアログ用
-        Dim RecvDataHeader As Byte() = New Byte(63) {}
+        Dim RecvDataHeader As Byte() = New Byte(GC_HEADER_LEN - 1) {}
         Dim RecvDataBody() As Byte = Nothing
 
         errSeq = 0
@@ -1935,26 +1935,26 @@ Public Class mdiIOAssign
                     'ﾃﾞｰﾀ有り
 
                     'ﾃﾞｰﾀ長のチェック
-                    If e.RspData.Length >= 64 Then
+                    If e.RspData.Length >= GC_HEADER_LEN Then
                         '受信ﾃﾞｰﾀがﾍｯﾀﾞー部64byte以上あるなら
 
                         'ﾃﾞｰﾀｺﾋﾟｰ
                         'ﾍｯﾀﾞー先ﾃﾞｰﾀ(64byte)
-                        Array.Copy(e.RspData, 0, RecvDataHeader, 0, 64)
+                        Array.Copy(e.RspData, 0, RecvDataHeader, 0, GC_HEADER_LEN)
                         'ﾍｯﾀﾞー部にﾃﾞｰﾀをｾｯﾄ
                         m_clsDataFormat.RspHData = RecvDataHeader
 
                         'ﾃﾞｰﾀ後続部がある　分配を行う
 
-                        If e.RspData.Length > 64 Then
+                        If e.RspData.Length > GC_HEADER_LEN Then
                             Dim i01 As Integer
-                            i01 = e.RspData.Length - 64
+                            i01 = e.RspData.Length - GC_HEADER_LEN
 
 
                             ' This is an upper bound, not a length. An 80-byte reply gives i01 =
                             ' 16 and a body with indexes 0 to 15.
                             ReDim RecvDataBody(i01 - 1)
-                            Array.Copy(e.RspData, 64, RecvDataBody, 0, i01)
+                            Array.Copy(e.RspData, GC_HEADER_LEN, RecvDataBody, 0, i01)
 
 
                         Else

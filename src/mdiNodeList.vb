@@ -1586,7 +1586,7 @@ Public Class mdiNodeList
 
     Dim strResult As String = String.Empty
     Dim strErrMsg As String = String.Empty
-    Dim bytHData(63) As Byte
+    Dim bytHData(GC_HEADER_LEN - 1) As Byte
     Dim bytMData() As Byte = Nothing
     Dim intMMinLenth As Integer
     Dim intResult As Integer
@@ -1628,19 +1628,19 @@ Public Class mdiNodeList
         If Not IsNothing(e.RspData) Then
 
           'Header部とﾃﾞｰﾀ部を分けて取得
-          If e.RspData.Length >= 64 Then
+          If e.RspData.Length >= GC_HEADER_LEN Then
             'Header部取得
-            Array.Copy(e.RspData, 0, bytHData, 0, 64)
+            Array.Copy(e.RspData, 0, bytHData, 0, GC_HEADER_LEN)
             mClsDataFormat.RspHData = bytHData
 
             'ﾃﾞｰﾀ部取得
-            If e.RspData.Length > 64 Then
+            If e.RspData.Length > GC_HEADER_LEN Then
               '最小データ長を求めてやる
-              intMMinLenth = e.RspData.Length - 64
+              intMMinLenth = e.RspData.Length - GC_HEADER_LEN
               ' The data part is whatever follows the 64-byte header. An 80-byte reply gives a
               ' 16-byte buffer, indices 0 to 15.
               ReDim bytMData(intMMinLenth - 1)
-              Array.Copy(e.RspData, 64, bytMData, 0, intMMinLenth)
+              Array.Copy(e.RspData, GC_HEADER_LEN, bytMData, 0, intMMinLenth)
             Else
               bytMData = Nothing
             End If

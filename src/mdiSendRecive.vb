@@ -434,7 +434,7 @@ Public Class mdiSendRecive
                             ' Size is read as decimal. A value outside 1–1024 gives 16103.
                             ' Non-numeric text throws from Convert and ends as 10001.
                             wkintSize = Convert.ToUInt16(Me.txtSize.Text.Trim, 10)
-                            If wkintSize < 1 Or wkintSize > 1024 Then
+                            If wkintSize < 1 Or wkintSize > GC_DATA_LEN Then
                                 '範囲外
                                 Throw New InputValueErrException(16103, "")
                             End If
@@ -1677,7 +1677,7 @@ Public Class mdiSendRecive
         ' This setting applies to every control in the process, not only this form. With it off,
         ' this handler sets the text box and button states directly.
         System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
-        ReDim HDBuffer(63)
+        ReDim HDBuffer(GC_HEADER_LEN - 1)
         WkhBuffer = Nothing
         recData = Nothing
         ResBuf = Nothing
@@ -1701,18 +1701,18 @@ Public Class mdiSendRecive
                 If Not IsNothing(e.RspData) Then
 
                     'ヘッダー分64バイト以上の大きさがあれば
-                    If e.RspData.Length >= 64 Then
+                    If e.RspData.Length >= GC_HEADER_LEN Then
                         'ＨＥＡＤＥＲ 64バイトを取得 -------------------
-                        Array.Copy(e.RspData, 0, HDBuffer, 0, 64)
+                        Array.Copy(e.RspData, 0, HDBuffer, 0, GC_HEADER_LEN)
                         m_clsDataFormat.RspHData = HDBuffer
 
                         'データ部取得 --------------------------------------------------------------
                         'データ長が64バイトを超えていればデータを取得
-                        If e.RspData.Length > 64 Then
-                            ReqBufSize = e.RspData.Length - 64
+                        If e.RspData.Length > GC_HEADER_LEN Then
+                            ReqBufSize = e.RspData.Length - GC_HEADER_LEN
                             'データバッファ取得
                             ReDim WkhBuffer(ReqBufSize - 1)
-                            Array.Copy(e.RspData, 64, WkhBuffer, 0, ReqBufSize)
+                            Array.Copy(e.RspData, GC_HEADER_LEN, WkhBuffer, 0, ReqBufSize)
                         Else
                             WkhBuffer = Nothing
                         End If
