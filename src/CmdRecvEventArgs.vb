@@ -6,7 +6,7 @@ Imports Microsoft.VisualBasic
 Public Class CmdRecvEventArgs
     Inherits EventArgs
     Private m_strIpAddr As String
-    Private m_iCommndCd As Integer
+    Private m_iCommandCd As Integer
     Private m_iEndCd As Integer
     Private m_byRspData() As Byte
 
@@ -20,10 +20,10 @@ Public Class CmdRecvEventArgs
     End Property
     Public Property CommandCd() As Integer
         Set(ByVal value As Integer)
-            m_iCommndCd = value
+            m_iCommandCd = value
         End Set
         Get
-            Return m_iCommndCd
+            Return m_iCommandCd
         End Get
     End Property
     Public Property EndCd() As Integer

@@ -52,7 +52,7 @@ Public Class clsDataFormat
     ''' <summary>
     ''' Each value is the byte width of the header field with the same suffix above. Offset plus
     ''' width gives the next offset: SA 8 + 3 = SNA 11, DA 12 + 3 = DNA 15, and RCT 62 + 2 = 64,
-    ''' which equals HAEDER_LENGTH. Keep both blocks in step when a field is resized.
+    ''' which equals HEADER_LENGTH. Keep both blocks in step when a field is resized.
     ''' </summary>
     Private Const DC_LN_TFL As Integer = 4
     Private Const DC_LN_SA As Integer = 3
@@ -85,7 +85,7 @@ Public Class clsDataFormat
     Private Const DC_LN_RCT As Integer = 2
 
     ' 	長さ定数
-    Private Const HAEDER_LENGTH As Integer = 64
+    Private Const HEADER_LENGTH As Integer = 64
     Private Const MAX_DATA_LENGTH As Integer = 1024
 
 
@@ -936,9 +936,9 @@ Public Class clsDataFormat
             Dim ret As UInt32
             Dim workbuf(3) As Byte
             Try
-                ' HAEDER_LENGTH here is only the body offset 64, between LKS (60) and the literal
+                ' HEADER_LENGTH here is only the body offset 64, between LKS (60) and the literal
                 ' 68. It does not skip a header, because RspData holds the body alone.
-                Array.Copy(Me.RspData, HAEDER_LENGTH, workbuf, 0, 4)
+                Array.Copy(Me.RspData, HEADER_LENGTH, workbuf, 0, 4)
                 ret = BitConverter.ToUInt32(workbuf, 0)
             Catch ex As Exception
                 ret = &H0
@@ -1365,9 +1365,9 @@ Public Class clsDataFormat
             Dim ret As UInt32
             Dim workbuf(3) As Byte
             Try
-                ' HAEDER_LENGTH only supplies body offset 64, the count paired with the 8th
+                ' HEADER_LENGTH only supplies body offset 64, the count paired with the 8th
                 ' address at 60.
-                Array.Copy(Me.RspData, HAEDER_LENGTH, workbuf, 0, 4)
+                Array.Copy(Me.RspData, HEADER_LENGTH, workbuf, 0, 4)
                 ret = BitConverter.ToUInt32(workbuf, 0)
             Catch ex As Exception
                 ret = &H0
@@ -2218,7 +2218,7 @@ Public Class clsDataFormat
 
         '　RCT：ルータノード制御  ##
         ReDim Buffer(1)
-        ' RCT covers bytes 62-63, so the buffer must be at least HAEDER_LENGTH (64) bytes long.
+        ' RCT covers bytes 62-63, so the buffer must be at least HEADER_LENGTH (64) bytes long.
         Array.Copy(outBuffer, DC_SP_RCT, Buffer, 0, 2)
         If BitConverter.IsLittleEndian = True Then
             Array.Reverse(Buffer)

@@ -38,16 +38,16 @@ Public Class clsFLNSetupTool
     Const MC_PROTCOL_NON As Integer = 9
 
     Const MC_H_TYPE As String = "FACN"  '' ヘッダタイプ
-    Const HAEDER_LENGTH As Integer = 64    '' ヘッダ長
+    Const HEADER_LENGTH As Integer = 64    '' ヘッダ長
     ''' <summary>
-    ''' The TCP reply buffer is this size plus HAEDER_LENGTH, 1088 bytes in all.
+    ''' The TCP reply buffer is this size plus HEADER_LENGTH, 1088 bytes in all.
     ''' </summary>
     Const DATA_LENGTH As Integer = 1024  '' 本体データ(一括取得の場合)
     ''' <summary>
-    ''' ACK_HAEDER_LENGTH doubles as the length of H_TYPE and of SEQ, and 5 times it gives 20, the
+    ''' ACK_HEADER_LENGTH doubles as the length of H_TYPE and of SEQ, and 5 times it gives 20, the
     ''' offset of SEQ.
     ''' </summary>
-    Const ACK_HAEDER_LENGTH As Integer = 4  '' 受信時のシーケンス格納位置一の位置
+    Const ACK_HEADER_LENGTH As Integer = 4  '' 受信時のシーケンス格納位置一の位置
     Const ACK_DATA_LENGTH As Integer = 16  '' 受信時のシーケンス格納位置一の位置
     ''' <summary>
     ''' Both transports use port 55004. The TCP constant is defined from the UDP one, so changing
@@ -80,7 +80,7 @@ Public Class clsFLNSetupTool
     ''' copied in host byte order. Initialize must run before GetBytes, because H_TYPE stays Nothing
     ''' until then and encoding Nothing would throw.
     ''' </summary>
-    Private Structure stcDF_HEDDER
+    Private Structure stcDF_HEADER
 
         Public H_TYPE As String                 '' データ　H_TYPE " = FACN" 
         Public TFL As UInteger                  '' トータルフレンス数
@@ -163,7 +163,7 @@ Public Class clsFLNSetupTool
             '-----------------------------------------------------
             '' 格納用バッファ宣言(4バイト)
             '-----------------------------------------------------
-            ReDim outBuffer(HAEDER_LENGTH - 1)
+            ReDim outBuffer(HEADER_LENGTH - 1)
 
             '-----------------------------------------------------
             '' ヘッダータイプ
@@ -545,12 +545,12 @@ Public Class clsFLNSetupTool
                             Optional ByVal piVarSize As UInt16 = 0) As Integer
 
         CmdSend = 0
-        Dim pstcHeader As stcDF_HEDDER = New stcDF_HEDDER
+        Dim pstcHeader As stcDF_HEADER = New stcDF_HEADER
         Dim i As Integer
         Dim strHexData As String = String.Empty
         Dim strTemp As String = String.Empty
-        Dim hedData() As Byte = New Byte(HAEDER_LENGTH - 1) {}
-        Dim dataToSend() As Byte = New Byte(HAEDER_LENGTH + piSendLength - 1) {}
+        Dim hedData() As Byte = New Byte(HEADER_LENGTH - 1) {}
+        Dim dataToSend() As Byte = New Byte(HEADER_LENGTH + piSendLength - 1) {}
 
         ' A null or malformed address string fails in IPAddress.Parse and is returned as
         ' PARAM_ERROR by the catch blocks below.
@@ -578,7 +578,7 @@ Public Class clsFLNSetupTool
                 ' TFL counts the header plus the payload: a 10-byte payload gives 64 + 10 = 74. It
                 ' is set even when pbySendData is Nothing, and in that case the payload bytes are
                 ' sent as zeros.
-                pstcHeader.TFL = Convert.ToUInt32(HAEDER_LENGTH + piSendLength)
+                pstcHeader.TFL = Convert.ToUInt32(HEADER_LENGTH + piSendLength)
                 pstcHeader.SNA = 0
                 pstcHeader.DNA = Me.m_IPAddress.GetAddressBytes()(3)
 
@@ -591,12 +591,12 @@ Public Class clsFLNSetupTool
                 pstcHeader.GetBytes(hedData)
 
                 '' ヘッダーデータ + 本体データ
-                Array.Copy(hedData, 0, dataToSend, 0, HAEDER_LENGTH)
+                Array.Copy(hedData, 0, dataToSend, 0, HEADER_LENGTH)
                 '' 本体データがある場合には 
                 If Not IsNothing(pbySendData) Then
                     ' Exactly piSendLength bytes are copied. If pbySendData is shorter than that,
                     ' Array.Copy throws and CmdSend returns SYSTEM_ERROR.
-                    Array.Copy(pbySendData, 0, dataToSend, HAEDER_LENGTH, piSendLength)
+                    Array.Copy(pbySendData, 0, dataToSend, HEADER_LENGTH, piSendLength)
                 End If
                 'デバッグ時のみ
 
@@ -807,7 +807,7 @@ Public Class clsFLNSetupTool
     Private Sub ListenerTCP()
 
         ' Replies are read into a fixed buffer of 1024 + 64 = 1088 bytes.
-        Dim arrResponseBuffer(DATA_LENGTH + (HAEDER_LENGTH) - 1) As Byte
+        Dim arrResponseBuffer(DATA_LENGTH + (HEADER_LENGTH) - 1) As Byte
         Dim tmpRecvResponseBuffer() As Byte = Nothing
         Dim tmpRecvBuffer() As Byte = Nothing
         Dim bufPointer() As Byte = Nothing
@@ -855,13 +855,13 @@ Public Class clsFLNSetupTool
 
 
                 '' 本データからメッセージシーケンスを切り出し 
-                ReDim tmpRecvBuffer(ACK_HAEDER_LENGTH - 1)
-                Array.Copy(arrResponseBuffer, 0, tmpRecvBuffer, 0, ACK_HAEDER_LENGTH)
+                ReDim tmpRecvBuffer(ACK_HEADER_LENGTH - 1)
+                Array.Copy(arrResponseBuffer, 0, tmpRecvBuffer, 0, ACK_HEADER_LENGTH)
                 '--------------------------------------------------------
                 '' H_TYPEのチェック
                 '--------------------------------------------------------
                 '' デバイスからのレスポンスではない場合エラーを返す
-                strTmp = System.Text.Encoding.ASCII.GetString(tmpRecvBuffer, 0, ACK_HAEDER_LENGTH)
+                strTmp = System.Text.Encoding.ASCII.GetString(tmpRecvBuffer, 0, ACK_HEADER_LENGTH)
                 If strTmp = MC_H_TYPE Then
 
                     '--------------------------------------------------------
@@ -1075,15 +1075,15 @@ Public Class clsFLNSetupTool
                 If remoteEP.Address.Equals(Me.m_IPAddress) Then
                     ' Anything shorter than a full header is dropped. This also keeps the reads at
                     ' offsets 20 and 40 inside the datagram.
-                    If tmpRecvBuffer.Length >= HAEDER_LENGTH Then
-                        ReDim tmpRecvBuffer1(ACK_HAEDER_LENGTH - 1)
-                        Array.Copy(tmpRecvBuffer, 0, tmpRecvBuffer1, 0, ACK_HAEDER_LENGTH)
+                    If tmpRecvBuffer.Length >= HEADER_LENGTH Then
+                        ReDim tmpRecvBuffer1(ACK_HEADER_LENGTH - 1)
+                        Array.Copy(tmpRecvBuffer, 0, tmpRecvBuffer1, 0, ACK_HEADER_LENGTH)
 
-                        strTmp = System.Text.Encoding.ASCII.GetString(tmpRecvBuffer1, 0, ACK_HAEDER_LENGTH)
+                        strTmp = System.Text.Encoding.ASCII.GetString(tmpRecvBuffer1, 0, ACK_HEADER_LENGTH)
                         If strTmp = MC_H_TYPE Then
                             ReDim tmpRecvBuffer1(3)
                             '' 本データからレスポンスシーケンスを切り出し 
-                            Array.Copy(tmpRecvBuffer, 5 * ACK_HAEDER_LENGTH, tmpRecvBuffer1, 0, ACK_HAEDER_LENGTH)
+                            Array.Copy(tmpRecvBuffer, 5 * ACK_HEADER_LENGTH, tmpRecvBuffer1, 0, ACK_HEADER_LENGTH)
                             '' リトルエンディアンの場合逆転 
                             If BitConverter.IsLittleEndian Then
                                 Array.Reverse(tmpRecvBuffer1)

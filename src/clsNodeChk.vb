@@ -88,8 +88,8 @@ Public Class clsNodeChk
         Dim ChkEndDate As String                                '測定終了時間
         Dim MaxTime As UInt32                                   '最大トークン保持時間
         Dim MinTime As UInt32                                   '最小トークン保持時間
-        Dim MaxAverege As UInt32                                '最大トークン保持時間（平均)[10ms]
-        Dim MinAverege As UInt32                                '最小トークン保持時間（平均)[10ms]
+        Dim MaxAverage As UInt32                                '最大トークン保持時間（平均)[10ms]
+        Dim MinAverage As UInt32                                '最小トークン保持時間（平均)[10ms]
         Dim TokenDesCount As UInt32                             'トークン消失数
         Dim TokenDesTime As UInt32                              'トークン消失数（時間)[ｻｲｸﾙ]
         Dim TokenCreCount As UInt32                             '重複トークン生成数
@@ -1295,8 +1295,8 @@ Public Class clsNodeChk
                                 .TokenHoldTime(lngRowcnt).MinTime = m_clsDataFormat.CMD221_TokenHoldTimeMin
                                 ' The averages are always stored as 0; they are not taken from the
                                 ' reply.
-                                .TokenHoldTime(lngRowcnt).MaxAverege = 0
-                                .TokenHoldTime(lngRowcnt).MinAverege = 0
+                                .TokenHoldTime(lngRowcnt).MaxAverage = 0
+                                .TokenHoldTime(lngRowcnt).MinAverage = 0
                                 .TokenHoldTime(lngRowcnt).TokenDesCount = m_clsDataFormat.CMD221_TokenDesCount
                                 .TokenHoldTime(lngRowcnt).TokenDesTime = m_clsDataFormat.CMD221_TokenDesTime
                                 .TokenHoldTime(lngRowcnt).TokenCreCount = m_clsDataFormat.CMD221_TokenCreCount

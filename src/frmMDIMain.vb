@@ -598,7 +598,7 @@ End Class
 ''' CSV読込時キャンセル押下時エラー
 ''' </summary>
 ''' <remarks></remarks>
-Public Class IO_ReadCSVCacelException
+Public Class IO_ReadCSVCancelException
     Inherits ApplicationException
 
     '元発生させたのエラーコード
@@ -700,7 +700,7 @@ End Class
 ''' IOメモリへのセットエラー(主にIO容量オーバー時に発生)
 ''' </summary>
 ''' <remarks></remarks>
-Public Class IO_SetCommnadErrException
+Public Class IO_SetCommandErrException
     Inherits ApplicationException
 
     '元発生させたのエラーコード

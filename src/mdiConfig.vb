@@ -1406,7 +1406,7 @@ Public Class mdiConfig
 
         Const cFncName As String = "CmdRecv"
         Dim intRet As Integer
-        Dim Recvie_Buf() As Byte
+        Dim Recv_Buf() As Byte
         Dim Buffer() As Byte
         Dim intRLength As Integer
         Dim intBLength As Integer
@@ -1422,7 +1422,7 @@ Public Class mdiConfig
         System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
 
         ReDim Buffer(GC_HEADER_LEN - 1)
-        Recvie_Buf = Nothing
+        Recv_Buf = Nothing
 
         strMsg = String.Empty
         intRet = 0
@@ -1465,10 +1465,10 @@ Public Class mdiConfig
                         If e.RspData.Length > GC_HEADER_LEN Then
                             intBLength = e.RspData.Length - GC_HEADER_LEN
                             'データ部分のデータ格納
-                            ReDim Recvie_Buf((intBLength - 1))
-                            Array.Copy(e.RspData, GC_HEADER_LEN, Recvie_Buf, 0, intBLength)
+                            ReDim Recv_Buf((intBLength - 1))
+                            Array.Copy(e.RspData, GC_HEADER_LEN, Recv_Buf, 0, intBLength)
                         Else
-                            Recvie_Buf = Nothing
+                            Recv_Buf = Nothing
                             Throw New CommandRecvErrException(4, "受信ﾃﾞｰﾀ ﾃﾞｰﾀ部分がありません")
                         End If
                     Else
@@ -1485,7 +1485,7 @@ Public Class mdiConfig
                             '****************************************************************
                             '受信データの値を画面に設定する
                             '****************************************************************
-                            m_clsDataFormat.RspData = Recvie_Buf
+                            m_clsDataFormat.RspData = Recv_Buf
                             Dim strGetWork As String
 
                             strGetWork = m_clsDataFormat.CMD224_Com1Address
@@ -1512,7 +1512,7 @@ Public Class mdiConfig
                             '****************************************************************
                             '受信データの値を画面に設定する
                             '****************************************************************
-                            m_clsDataFormat.RspData = Recvie_Buf
+                            m_clsDataFormat.RspData = Recv_Buf
                             Dim strGetWork As String
 
                             strGetWork = m_clsDataFormat.CMD227_Com1Address

@@ -291,7 +291,7 @@ Public Class mdiDispComAssign
 
         ' A row is a 4-digit hex offset (row × 16, e.g. row 3 → "0030") and a space, followed by
         ' sixteen 5-character cells.
-        Dim strRowdATA As String        ' 1行のディスプレイUnit
+        Dim strRowData As String        ' 1行のディスプレイUnit
         Dim strColadata As String       ' 1桁データを編集
         Dim i As Integer                ' カウンタ用(ROW)
         Dim j As Integer                ' カウンタ用(COL)
@@ -300,7 +300,7 @@ Public Class mdiDispComAssign
 
         ' 初期処理
         Fnc_SetStrComMem = 0          ' 初期値は正常終了
-        strRowdATA = ""
+        strRowData = ""
         strColadata = ""
 
         ' ｺﾓﾝﾒﾓﾘ関する処理を実施
@@ -319,7 +319,7 @@ Public Class mdiDispComAssign
             For i = 0 To nRowCount
 
                 ' 行番号をセット(16進の0000形式へ)
-                strRowdATA = (i * 16).ToString("X4") & " "
+                strRowData = (i * 16).ToString("X4") & " "
 
                 ' pInputBytesのCOL分ループ
                 For j = 0 To nColCount
@@ -351,11 +351,11 @@ Public Class mdiDispComAssign
                     End Select
 
                     ' 1桁ごとのデータをﾕﾆｯﾄにセット
-                    strRowdATA = strRowdATA & strColadata
+                    strRowData = strRowData & strColadata
                 Next j
 
                 ' バイト配列に設定
-                pOutputStr(i) = strRowdATA
+                pOutputStr(i) = strRowData
             Next i
 
         Catch ex As Exception

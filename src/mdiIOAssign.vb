@@ -21,7 +21,7 @@ Public Class mdiIOAssign
         Public Out_IOSize As Integer            'IO出力ｻｲｽﾞ
         Public In_STAddress As String           '入力ｽﾃｰﾀｽｱﾄﾞﾚｽ
         Public In_STFiled As Integer            '入力ｽﾃｰﾀｽ領域
-        Public Out_STAddess As String           '出力ｽﾃｰﾀｽｱﾄﾞﾚｽ
+        Public Out_STAddress As String           '出力ｽﾃｰﾀｽｱﾄﾞﾚｽ
         Public Out_STFiled As Integer           '出力ｽﾃｰﾀｽ領域
         Public Com1_Address As String           '	ｺﾓﾝ1ｱﾄﾞﾚｽ
         Public Com1_Size As Integer             '	ｺﾓﾝ1ｻｲｽﾞ
@@ -756,7 +756,7 @@ Public Class mdiIOAssign
                                 Recv_RltCount = SendData.Length
                             Else
                                 'ﾃﾞｰﾀｾｯﾄ失敗　エラーのまま呼び出し元に
-                                Throw New IO_SetCommnadErrException(rtn, "送信ﾃﾞｰﾀ生成中にｴﾗｰが発生しました")
+                                Throw New IO_SetCommandErrException(rtn, "送信ﾃﾞｰﾀ生成中にｴﾗｰが発生しました")
                             End If
 
                             'ここまでで1ｽﾚｰﾌﾞ分送信ﾃﾞｰﾀ作成済み
@@ -785,7 +785,7 @@ Public Class mdiIOAssign
                                 GclsLogOutput.WriteLogString(2, cModuleName + "." + subName + " " + errLogMsg)
                                 ' Send codes 1 to 4 have no case in the catch below, so they are
                                 ' handled by Case Else; 999 has its own case.
-                                Throw New IO_SetCommnadErrException(rtn, setMsg)
+                                Throw New IO_SetCommandErrException(rtn, setMsg)
                             End If
 
                             ' This loop has no timeout of its own and ends only when CmdRecv, or a
@@ -799,7 +799,7 @@ Public Class mdiIOAssign
                             ' Any value other than 1 is the error code mapped in CmdRecv, and it
                             ' is handled by the catch below.
                             If m_RecvFlg <> 1 Then
-                                Throw New IO_SetCommnadErrException(m_RecvFlg, "")
+                                Throw New IO_SetCommandErrException(m_RecvFlg, "")
                             End If
                             'ここまでで送信相手から1ｽﾚｰﾌﾞ分のPOST応答を受信済み
                         Next
@@ -820,7 +820,7 @@ Public Class mdiIOAssign
                             Recv_RltCount = SendData.Length
                         Else
                             'ﾃﾞｰﾀｾｯﾄ失敗　エラーのまま呼び出し元に
-                            Throw New IO_SetCommnadErrException(rtn, "送信ﾃﾞｰﾀ生成中にｴﾗｰが発生しました")
+                            Throw New IO_SetCommandErrException(rtn, "送信ﾃﾞｰﾀ生成中にｴﾗｰが発生しました")
                         End If
 
                         'ここまでで1ｽﾚｰﾌﾞ分送信ﾃﾞｰﾀ作成済み
@@ -847,7 +847,7 @@ Public Class mdiIOAssign
                             GclsLogOutput.WriteLogString(2, cModuleName + "." + subName + " " + errLogMsg)
                             ' This path throws 10001, which has no case below and is handled by
                             ' Case Else.
-                            Throw New IO_SetCommnadErrException(10001, setMsg)
+                            Throw New IO_SetCommandErrException(10001, setMsg)
                         End If
 
                         While m_RecvFlg = 0
@@ -855,7 +855,7 @@ Public Class mdiIOAssign
                             Application.DoEvents()
                         End While
                         If m_RecvFlg <> 1 Then
-                            Throw New IO_SetCommnadErrException(m_RecvFlg, "")
+                            Throw New IO_SetCommandErrException(m_RecvFlg, "")
                         End If
                         'ここまでで送信相手から1ｽﾚｰﾌﾞ分のPOST応答を受信済み
                     End If
@@ -864,10 +864,10 @@ Public Class mdiIOAssign
                     GclsLogOutput.WriteLogString(2, cModuleName + "." + subName + " ｺｰﾄﾞ=001:ｼｽﾃﾑｴﾗｰ ﾎﾟｰﾄｵｰﾌﾟﾝ失敗")
                     ' Open's result is offset by MC_DATA_NOTHING. An Open result of 1 gives 101,
                     ' the port open failure case below.
-                    Throw New IO_SetCommnadErrException(rtn + MC_DATA_NOTHING, "")
+                    Throw New IO_SetCommandErrException(rtn + MC_DATA_NOTHING, "")
                 End If
             End If
-        Catch ioex As IO_SetCommnadErrException
+        Catch ioex As IO_SetCommandErrException
             '上位呼び出し元で処理
             Select Case ioex.OrgResult
 
@@ -1203,7 +1203,7 @@ Public Class mdiIOAssign
                         m_IOAssignList(i).Out_IOSize,
                         m_IOAssignList(i).In_STAddress,
                         m_IOAssignList(i).In_STFiled,
-                        m_IOAssignList(i).Out_STAddess,
+                        m_IOAssignList(i).Out_STAddress,
                         m_IOAssignList(i).Out_STFiled,
                         m_IOAssignList(i).Com1_Address,
                         m_IOAssignList(i).Com1_Size,
@@ -1604,11 +1604,11 @@ Public Class mdiIOAssign
                 If ret <> vbYes Then
                     ' 99 tells cmdInputCSV_Click to clear the grid without showing another
                     ' message.
-                    Throw New IO_ReadCSVCacelException(99, "")
+                    Throw New IO_ReadCSVCancelException(99, "")
                 End If
             End If
 
-        Catch ioex As IO_ReadCSVCacelException
+        Catch ioex As IO_ReadCSVCancelException
             rtn = ioex.OrgResult
             pErrMsg = "CSV取込を中止しました。"
             GclsLogOutput.WriteLogString(2, cModuleName + "." + subName + " CSVﾌｧｲﾙ読込中止[ﾌｧｲﾙ名:" + pFileName + "]")
@@ -2021,7 +2021,7 @@ Public Class mdiIOAssign
                                         .Out_IOSize = m_clsDataFormat.CMD219_OUT_IOSize
                                         .In_STAddress = m_clsDataFormat.CMD219_IN_STAddress
                                         .In_STFiled = m_clsDataFormat.CMD219_IN_STFiled
-                                        .Out_STAddess = m_clsDataFormat.CMD219_OUT_STAddress
+                                        .Out_STAddress = m_clsDataFormat.CMD219_OUT_STAddress
                                         .Out_STFiled = m_clsDataFormat.CMD219_OUT_STFiled
                                         'ｻｲｽﾞやｱﾄﾞﾚｽはﾏｽﾀから取得
                                         .Com1_Address = GclsNodeList.Com1AdressA_NodeNo(.NodeNo)

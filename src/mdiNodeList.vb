@@ -22,8 +22,8 @@ Public Class mdiNodeList
   Private Const C_LOGMSG_RESET_OK As String = "ﾉｰﾄﾞﾘｾｯﾄに成功しました。"
   Private Const C_LOGMSG_RESET_NG As String = "ﾉｰﾄﾞﾘｾｯﾄに失敗しました。"
 
-  Private Const C_LOGMSG_CHACK_S As String = "ﾉｰﾄﾞ測定を開始します。"
-  Private Const C_LOGMSG_CHACK_NG As String = "ﾉｰﾄﾞ測定中止しました。"
+  Private Const C_LOGMSG_CHECK_S As String = "ﾉｰﾄﾞ測定を開始します。"
+  Private Const C_LOGMSG_CHECK_NG As String = "ﾉｰﾄﾞ測定中止しました。"
 
   Private Const C_LOGMSG_OUTPUT_S As String = "ﾉｰﾄﾞ検索ﾘｽﾄをCSV出力します。"
   Private Const C_LOGMSG_OUTPUT_OK As String = "ﾉｰﾄﾞ検索ﾘｽﾄのCSV出力に成功しました。"
@@ -38,7 +38,7 @@ Public Class mdiNodeList
   Private Const COL_NODE_NAME As Integer = 2
   Private Const COL_CLASS_NAME As Integer = 3
   Private Const COL_VENDER_NAME As Integer = 4
-  Private Const COL_VEBDER_STYLE As Integer = 5
+  Private Const COL_VENDER_STYLE As Integer = 5
   Private Const COL_UP_STATE As Integer = 6
   Private Const COL_FA_STATE As Integer = 7
   Private Const COL_MY_STATE As Integer = 8
@@ -199,7 +199,7 @@ Public Class mdiNodeList
 
     Try
 
-      GclsLogOutput.WriteLogString(1, C_LOGMSG_CHACK_S)
+      GclsLogOutput.WriteLogString(1, C_LOGMSG_CHECK_S)
 
       '選択されているﾉｰﾄﾞ数を取得
       For intIdx = 0 To dgvNodeList.RowCount - 1
@@ -359,7 +359,7 @@ Public Class mdiNodeList
             strMsg1 = "対象のﾉｰﾄﾞのﾁｪｯｸをしてください。"
         End Select
 
-        GclsLogOutput.WriteLogString(1, C_LOGMSG_CHACK_NG)
+        GclsLogOutput.WriteLogString(1, C_LOGMSG_CHECK_NG)
 
         If Not String.IsNullOrEmpty(strMsg1) Then
 
@@ -825,7 +825,7 @@ Public Class mdiNodeList
           dgvNodeList.Item(COL_NODE_NAME, intIdx).Value = GclsNodeList.NodeNameA(intIdx)
           dgvNodeList.Item(COL_CLASS_NAME, intIdx).Value = GclsNodeList.ClassNameA(intIdx)
           dgvNodeList.Item(COL_VENDER_NAME, intIdx).Value = GclsNodeList.VenderNameA(intIdx)
-          dgvNodeList.Item(COL_VEBDER_STYLE, intIdx).Value = GclsNodeList.VenderStyleA(intIdx)
+          dgvNodeList.Item(COL_VENDER_STYLE, intIdx).Value = GclsNodeList.VenderStyleA(intIdx)
           dgvNodeList.Item(COL_UP_STATE, intIdx).Value = GclsNodeList.UpStateA(intIdx)
           dgvNodeList.Item(COL_FA_STATE, intIdx).Value = GclsNodeList.FAStateA(intIdx)
           dgvNodeList.Item(COL_MY_STATE, intIdx).Value = GclsNodeList.MyStateA(intIdx)
@@ -1588,7 +1588,7 @@ Public Class mdiNodeList
     Dim strErrMsg As String = String.Empty
     Dim bytHData(GC_HEADER_LEN - 1) As Byte
     Dim bytMData() As Byte = Nothing
-    Dim intMMinLenth As Integer
+    Dim intMDataLength As Integer
     Dim intResult As Integer
     Dim intRtn As Integer
 
@@ -1636,11 +1636,11 @@ Public Class mdiNodeList
             'ﾃﾞｰﾀ部取得
             If e.RspData.Length > GC_HEADER_LEN Then
               '最小データ長を求めてやる
-              intMMinLenth = e.RspData.Length - GC_HEADER_LEN
+              intMDataLength = e.RspData.Length - GC_HEADER_LEN
               ' The data part is whatever follows the 64-byte header. An 80-byte reply gives a
               ' 16-byte buffer, indices 0 to 15.
-              ReDim bytMData(intMMinLenth - 1)
-              Array.Copy(e.RspData, GC_HEADER_LEN, bytMData, 0, intMMinLenth)
+              ReDim bytMData(intMDataLength - 1)
+              Array.Copy(e.RspData, GC_HEADER_LEN, bytMData, 0, intMDataLength)
             Else
               bytMData = Nothing
             End If
