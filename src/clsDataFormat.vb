@@ -116,10 +116,9 @@ Public Class clsDataFormat
             Return Me.m_byRspHData
         End Get
         Set(ByVal RHeader() As Byte)
-            ' Not True is False, so this tests for a non-Nothing array. The array is cloned, so
-            ' later changes to the caller's buffer do not reach the stored copy. Nothing clears
-            ' the stored value, and every property then returns its fallback.
-            If IsNothing(RHeader) = Not True Then
+            ' The array is cloned, so later changes to the caller's buffer do not reach the stored
+            ' copy. Nothing clears the stored value, and every property then returns its fallback.
+            If Not IsNothing(RHeader) Then
                 Me.m_byRspHData = RHeader.Clone
             Else
                 Me.m_byRspHData = Nothing
@@ -140,7 +139,7 @@ Public Class clsDataFormat
         Set(ByVal RData As Byte())
             ' This works the same as the header setter: it clones a non-Nothing array and stores
             ' Nothing otherwise.
-            If IsNothing(RData) = Not True Then
+            If Not IsNothing(RData) Then
                 Me.m_byRspData = RData.Clone
             Else
                 Me.m_byRspData = Nothing
