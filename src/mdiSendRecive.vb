@@ -1609,7 +1609,7 @@ Public Class mdiSendRecive
                 ' Only commands 0–3 are range-checked; for the others any number passes.
                 Select Case cboCommand.SelectedIndex
                     Case Is = 0, 1                  'BIT READ/WRITE
-                        If WorkVal < 1 Or WorkVal > 1024 Then
+                        If WorkVal < 1 Or WorkVal > GC_DATA_LEN Then
                             Result = 2
                         End If
                     Case Is = 2, 3
