@@ -847,7 +847,7 @@ Public Class clsFLNSetupTool
                         End If
 
                     ' A reply that comes in parts is read on until the TFL at offset 4 has arrived.
-                    Loop While reErrCd > 0 AndAlso (Me.m_NetStream.DataAvailable OrElse i < 8 OrElse i < System.Net.IPAddress.NetworkToHostOrder(BitConverter.ToInt32(arrResponseBuffer, 4))) '' クライアント側の送信が終了するまで繰り返す
+                    Loop While reErrCd > 0 AndAlso (Me.m_NetStream.DataAvailable OrElse i < GDC_SP_TFL + GDC_LN_TFL OrElse i < System.Net.IPAddress.NetworkToHostOrder(BitConverter.ToInt32(arrResponseBuffer, GDC_SP_TFL))) '' クライアント側の送信が終了するまで繰り返す
                 Else
                     '' 読込み権限がない 
                     Throw New TCPReadErrException(421, "")
