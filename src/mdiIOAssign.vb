@@ -21,7 +21,7 @@ Public Class mdiIOAssign
         Public Out_IOSize As Integer            'IO出力ｻｲｽﾞ
         Public In_STAddress As String           '入力ｽﾃｰﾀｽｱﾄﾞﾚｽ
         Public In_STFiled As Integer            '入力ｽﾃｰﾀｽ領域
-        Public Out_STAddress As String           '出力ｽﾃｰﾀｽｱﾄﾞﾚｽ
+        Public Out_STAddress As String          '出力ｽﾃｰﾀｽｱﾄﾞﾚｽ
         Public Out_STFiled As Integer           '出力ｽﾃｰﾀｽ領域
         Public Com1_Address As String           '	ｺﾓﾝ1ｱﾄﾞﾚｽ
         Public Com1_Size As Integer             '	ｺﾓﾝ1ｻｲｽﾞ
